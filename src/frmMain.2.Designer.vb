@@ -1,0 +1,65 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents bs As System.Windows.Forms.BindingSource
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnARPNextImage As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnARPPrevImage As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnARPZoom As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnARPZoom100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPZoom150 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPZoom200 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPRotate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnARPCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnDisc As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnRegisterARPCD As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnExportARPCD As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPExit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnLbxNextImage As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLbxPrevImage As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLbxZoom As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnLbxZoom100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxZoom150 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxZoom200 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxRotate As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLbxCopy As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripDropDownButton3 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnLbxRegisterCD As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxExportCD As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxExit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ss As System.Windows.Forms.StatusStrip
+    Friend WithEvents ssInfo As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ssProgress As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents btnLbxFlip As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tabLbx As System.Windows.Forms.TabControl
+    Friend WithEvents tabLbxResults As System.Windows.Forms.TabPage
+    Friend WithEvents tabLbxAdvSearch As System.Windows.Forms.TabPage
+    Friend WithEvents tabARP As System.Windows.Forms.TabControl
+    Friend WithEvents tabARPResults As System.Windows.Forms.TabPage
+    Friend WithEvents tabARPAdvSearch As System.Windows.Forms.TabPage
+    Friend WithEvents sfd As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents fbd As System.Windows.Forms.FolderBrowserDialog
+
+    Friend WithEvents tabLbxSearch As TabPage
+    Friend WithEvents Label7 As Label
+    Friend WithEvents txtLbxLowAmount As TextBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents TableLayoutPanel3 As TableLayoutPanel
+    Friend WithEvents btnLbxClearCriteria As Button
+    Friend WithEvents btnLbxSearch As Button
+    Friend WithEvents Label4 As Label
+    Friend WithEvents TableLayoutPanel4 As TableLayoutPanel
+    Friend WithEvents txtLbxHighAmount As TextBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents dtpLbxLowSearch As DateTimePicker
+End Class

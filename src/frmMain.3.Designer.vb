@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents dtpLbxHighSearch As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txtLbxLowCheck As System.Windows.Forms.TextBox
+    Friend WithEvents txtLbxHighCheck As System.Windows.Forms.TextBox
+    Friend WithEvents chkLbxDateSearch As System.Windows.Forms.CheckBox
+    Friend WithEvents tabARPSearch As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel7 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtARPLowAmount As System.Windows.Forms.TextBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txtARPHighAmount As System.Windows.Forms.TextBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents dtpARPLowSearch As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpARPHighSearch As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txtARPLowCheck As System.Windows.Forms.TextBox
+    Friend WithEvents txtARPHighCheck As System.Windows.Forms.TextBox
+    Friend WithEvents chkARPDateSearch As System.Windows.Forms.CheckBox
+    Friend WithEvents TableLayoutPanel6 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnARPClearCriteria As System.Windows.Forms.Button
+    Friend WithEvents btnARPSearch As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents bgw As System.ComponentModel.BackgroundWorker
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnLbxAdvClearCriteria As System.Windows.Forms.Button
+    Friend WithEvents btnLbxAdvSearch As System.Windows.Forms.Button
+    Friend WithEvents dgvLbxSearch As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvARPSearch As System.Windows.Forms.DataGridView
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnARPAdvClearCriteria As System.Windows.Forms.Button
+    Friend WithEvents btnARPAdvSearch As System.Windows.Forms.Button
+    Friend WithEvents btnARPFlip As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnLbxAdmin As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnLbxAddUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxChangeSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxChangePassword As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPAdmin As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnARPAddUsers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPChangeSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPChangePassword As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxPrint As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnLbxPrintItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnLbxPrintBatch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPPrint As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents btnARPPrintItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnARPPrintBatch As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cboType As System.Windows.Forms.ComboBox
+    Friend WithEvents cboAdvType As System.Windows.Forms.ComboBox
+End Class
