@@ -51,7 +51,7 @@ Public Class frmLbxPrint
         Else
             ' The index file is encrypted on disk. It is decrypted into memory and parsed from
             ' there.
-            Dim memStreamXML As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & "lockbox.xml", clsEncrypt.CreateKey("YOUR_ENCRYPTION_KEY"), clsEncrypt.CreateIV("YOUR_ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+            Dim memStreamXML As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & "lockbox.xml", clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
             Dim srXML As New System.IO.StreamReader(memStreamXML)
             ImageXMLDoc.LoadXml(srXML.ReadToEnd)
             srXML.Close()
@@ -122,7 +122,7 @@ Public Class frmLbxPrint
                     ' Document children are read by position: 0 is the transaction, 3 the
                     ' processed date, 4 the front file, 5 the rear file, 7 the batch. Reordering
                     ' the XML breaks every caption and image lookup.
-                    Dim FrontMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(4).InnerXml, clsEncrypt.CreateKey("YOUR_ENCRYPTION_KEY"), clsEncrypt.CreateIV("YOUR_ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+                    Dim FrontMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(4).InnerXml, clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
                     Dim imgFront As System.Drawing.Image = System.Drawing.Image.FromStream(FrontMemStream)
 
                     ' Fronts under 1000 pixels high are treated as small items. Anything taller
@@ -170,7 +170,7 @@ Public Class frmLbxPrint
                             lboxPage.DrawText("Transaction: " & ImageXmlNode.ChildNodes(0).InnerXml.Substring(ImageXmlNode.ChildNodes(0).InnerXml.Length - 4), 4, 4.25, 2, 0.15)
                             lboxPage.DrawText("Batch: " & ImageXmlNode.ChildNodes(7).InnerXml, 6, 4.25, 2, 0.15)
 
-                            Dim RearMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, clsEncrypt.CreateKey("YOUR_ENCRYPTION_KEY"), clsEncrypt.CreateIV("YOUR_ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+                            Dim RearMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
                             Dim imgBack As System.Drawing.Image = System.Drawing.Image.FromStream(RearMemStream)
                             lboxPage.DrawImage(imgBack, 1, 5, 6.5, 3)
                             lboxPage.DrawText("Date Processed: " & ImageXmlNode.ChildNodes(3).InnerXml, 2, 8.25, 2, 0.15)
@@ -198,7 +198,7 @@ Public Class frmLbxPrint
                         lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
                         ' The back of a large item goes on its own following page.
                         If rbBack.Checked = True Then
-                            Dim RearMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, clsEncrypt.CreateKey("YOUR_ENCRYPTION_KEY"), clsEncrypt.CreateIV("YOUR_ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+                            Dim RearMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
                             Dim imgBack As System.Drawing.Image = System.Drawing.Image.FromStream(RearMemStream)
                             lboxPage.DrawImage(imgBack, 1, 0, 8.5, 10.5)
                             lboxPage.DrawText("Date Processed: " & ImageXmlNode.ChildNodes(3).InnerXml, 2, 10.75, 2, 0.15)

@@ -34,7 +34,7 @@ Public Class frmARPPrint
             Dim decryptedStream As MemoryStream
             ' The same key and IV decrypt both the index and every image file, and each file is
             ' decrypted fully into memory before use.
-            decryptedStream = New MemoryStream(encrypter.EncryptOrDecryptStream(driveName & "arp.xml", encrypter.CreateKey("YOUR_ENCRYPTION_KEY"), encrypter.CreateIV("YOUR_ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+            decryptedStream = New MemoryStream(encrypter.EncryptOrDecryptStream(driveName & "arp.xml", encrypter.CreateKey("<ENCRYPTION_KEY>"), encrypter.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
 
             Dim reader As New StreamReader(decryptedStream)
             Dim arpXmlContents As String = ""
@@ -98,7 +98,7 @@ Public Class frmARPPrint
             ' Child nodes are read by position: 3 is the process date, 4 the front file and 5 the
             ' rear file. Reordering the XML elements breaks this.
             frontFile = driveName & tranNode.ChildNodes(4).InnerXml
-            imgStream = New MemoryStream(encrypter.EncryptOrDecryptStream(frontFile, encrypter.CreateKey("YOUR_ENCRYPTION_KEY"), encrypter.CreateIV("YOUR_ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+            imgStream = New MemoryStream(encrypter.EncryptOrDecryptStream(frontFile, encrypter.CreateKey("<ENCRYPTION_KEY>"), encrypter.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
             Try
                 ' An unreadable front image skips the document before arpInt changes, so no empty
                 ' slot is left on the page.
@@ -136,7 +136,7 @@ Public Class frmARPPrint
                 arpPage.DrawText("Date Processed: " & tranNode.ChildNodes(3).InnerXml, 4, 4.05, 2, 0.15)
 
                 rearFile = driveName & tranNode.ChildNodes(5).InnerXml
-                imgStream = New MemoryStream(encrypter.EncryptOrDecryptStream(rearFile, encrypter.CreateKey("YOUR_ENCRYPTION_KEY"), encrypter.CreateIV("YOUR_ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+                imgStream = New MemoryStream(encrypter.EncryptOrDecryptStream(rearFile, encrypter.CreateKey("<ENCRYPTION_KEY>"), encrypter.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
                 Dim rearImage As System.Drawing.Image = System.Drawing.Image.FromStream(imgStream)
                 arpPage.DrawImage(rearImage, 1, 5, 6.5, 3)
                 arpPage.DrawText("Date Processed: " & tranNode.ChildNodes(3).InnerXml, 4, 8.05, 2, 0.15)

@@ -571,15 +571,15 @@ Public Class frmExport
                         cn2.Close()
                     End If
                     'Write data to file
-                    Dim fs1 As New System.IO.FileStream(fbd.SelectedPath & "\lockbox.txt", System.IO.FileMode.Append, System.IO.FileAccess.Write, IO.FileShare.Write)
-                    Dim sw1 As New System.IO.StreamWriter(fs1)
+                    Dim fs2 As New System.IO.FileStream(fbd.SelectedPath & "\lockbox.txt", System.IO.FileMode.Append, System.IO.FileAccess.Write, IO.FileShare.Write)
+                    Dim sw2 As New System.IO.StreamWriter(fs2)
                     ' An item with no Data rows never enters the loop. sb stays empty and a blank
                     ' line is written for that item.
-                    sw1.WriteLine(sb.ToString)
+                    sw2.WriteLine(sb.ToString)
                     ' Closing the writer flushes the line to disk before the file handle is
                     ' closed.
-                    sw1.Close()
-                    fs1.Close()
+                    sw2.Close()
+                    fs2.Close()
                 Loop
                 ' cn1 is closed after the last item's line has been written.
                 cn1.Close()
@@ -759,11 +759,11 @@ Public Class frmExport
                     cn2.Close()
                 End If
                 'Write data to file
-                Dim fs1 As New System.IO.FileStream(fbd.SelectedPath & "\lockbox.txt", System.IO.FileMode.Append, System.IO.FileAccess.Write, IO.FileShare.Write)
-                Dim sw1 As New System.IO.StreamWriter(fs1)
-                sw1.WriteLine(sb.ToString)
-                sw1.Close()
-                fs1.Close()
+                Dim fs2 As New System.IO.FileStream(fbd.SelectedPath & "\lockbox.txt", System.IO.FileMode.Append, System.IO.FileAccess.Write, IO.FileShare.Write)
+                Dim sw2 As New System.IO.StreamWriter(fs2)
+                sw2.WriteLine(sb.ToString)
+                sw2.Close()
+                fs2.Close()
             Next
             ' cn1 is closed after the last grid row has been written.
             cn1.Close()

@@ -15,7 +15,7 @@ Public Class frmLogin
         ElseIf RemoteLogin() Then
             blnAccessGranted = True
         ElseIf UnlockAdmin() Then
-            frmUsers.ShowDialog()
+            frmAdmin.ShowDialog()
             txtUsername.Text = ""
             txtPassword.Text = ""
             txtUsername.Focus()

@@ -458,4 +458,76 @@ Partial Public Class frmMain
 
 #End Region
 
+#Region " ARP Criteria and Grid Events "
+
+    ' The Checking Account tab's twins of the Lockbox tab's handlers.
+    Private Sub btnARPAdvClearCriteria_Click(sender As Object, e As EventArgs) Handles btnARPAdvClearCriteria.Click
+        dgvARPSearch.Rows.Clear()
+        dgvARPSearch.Rows.Add()
+        For i = dgvARPSearch.Columns.Count - 1 To 5 Step -1
+            dgvARPSearch.Columns.RemoveAt(i)
+        Next
+    End Sub
+
+    Private Sub btnARPClearCriteria_Click(sender As Object, e As EventArgs) Handles btnARPClearCriteria.Click
+        txtARPLowAmount.Text = ""
+        txtARPHighAmount.Text = ""
+        txtARPLowCheck.Text = ""
+        txtARPHighCheck.Text = ""
+        chkARPDateSearch.Checked = False
+        imgLBX2.View = Viscomsoft.Net.ImageViewer.ImageView.BestFit
+        imgLBX2.LoadImage("")
+        imgARP2.View = Viscomsoft.Net.ImageViewer.ImageView.BestFit
+        imgARP2.LoadImage("")
+        SplitContainer6.SplitterDistance = SplitContainer6.Width
+        SplitContainer2.SplitterDistance = SplitContainer2.Width
+        imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.None
+        imgLBX2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.None
+    End Sub
+
+    Private Sub dgvARPItems_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles dgvARPItems.SortCompare
+        ' Numeric cells compare as numbers (amounts included); the rest keep the default text sort.
+        If Not IsNumeric(e.CellValue1) Or Not IsNumeric(e.CellValue2) Then Exit Sub
+        e.SortResult = Decimal.Compare(CDec(e.CellValue1), CDec(e.CellValue2))
+        e.Handled = True
+    End Sub
+
+    Private Sub dgvARPSearch_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgvARPSearch.CellBeginEdit
+        ' A field name containing "Date" or "Amount" sets the type in column 2.
+        If e.ColumnIndex = 0 And InStr(dgvARPSearch.CurrentRow.Cells(0).Value, "Date") Then
+            dgvARPSearch.CurrentRow.Cells(2).Value = "Date"
+        ElseIf e.ColumnIndex = 0 And InStr(dgvARPSearch.CurrentRow.Cells(0).Value, "Amount") Then
+            dgvARPSearch.CurrentRow.Cells(2).Value = "Numeric"
+        End If
+        If e.ColumnIndex < 3 Then Exit Sub
+
+        ' A filter value on the last filled row opens a new row; one in the last column opens an "Or" column.
+        If e.ColumnIndex = 3 And dgvARPSearch.CurrentRow.Cells(0).Value <> "" And dgvARPSearch.CurrentRow.Cells(1).Value <> "" And dgvARPSearch.RowCount = e.RowIndex + 1 Then
+            dgvARPSearch.Rows.Add()
+        ElseIf dgvARPSearch.ColumnCount = (e.ColumnIndex + 1) Then
+            dgvARPSearch.Columns.Add("DataGridViewTextBoxColumn" & (e.ColumnIndex + 1), "Or")
+            dgvARPSearch.Columns("DataGridViewTextBoxColumn" & (e.ColumnIndex + 1)).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+            dgvARPSearch.Columns("DataGridViewTextBoxColumn" & (e.ColumnIndex + 1)).SortMode = DataGridViewColumnSortMode.NotSortable
+        End If
+    End Sub
+
+    Private Sub dgvARPSearch_UserDeletingRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowCancelEventArgs) Handles dgvARPSearch.UserDeletingRow
+        ' Row 0 can never be deleted, so the grid always keeps at least one criterion row.
+        If e.Row.Index = 0 Then e.Cancel = True
+    End Sub
+
+    Private Sub dgvARPSearch_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvARPSearch.CellEndEdit
+        If e.ColumnIndex < 3 Then Exit Sub
+        ' A value that does not parse as the chosen type downgrades the whole row to "Text".
+        If dgvARPSearch.CurrentCell.Value <> "" Then
+            If dgvARPSearch.CurrentRow.Cells(2).Value = "Numeric" And Not IsNumeric(dgvARPSearch.CurrentCell.Value) Then
+                dgvARPSearch.CurrentRow.Cells(2).Value = "Text"
+            ElseIf dgvARPSearch.CurrentRow.Cells(2).Value = "Date" And Not IsDate(dgvARPSearch.CurrentCell.Value) Then
+                dgvARPSearch.CurrentRow.Cells(2).Value = "Text"
+            End If
+        End If
+    End Sub
+
+#End Region
+
 End Class

@@ -19,6 +19,19 @@ Partial Public Class frmMain
             CurrentApp = 0
         End If
 
+        ' The remote connection that frmDB saved in db.txt is read back: SQLXML keeps its XML, and
+        ' SQLConnectionString is built from it as frmDB.OK_Click builds it.
+        If File.Exists("db.txt") Then
+            Dim enc As New clsEncrypt
+            Dim doc As New Xml.XmlDocument()
+            doc.Load(New MemoryStream(enc.EncryptOrDecryptStream("db.txt", enc.CreateKey("ENCRYPTION_KEY_PLACEHOLDER"), enc.CreateIV("ENCRYPTION_IV_PLACEHOLDER"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray))
+            SQLXML = doc.OuterXml
+            Dim Auth As Xml.XmlNode = doc.SelectSingleNode("/Root/Authentication")
+            SQLConnectionString = "server=" & doc.SelectSingleNode("/Root/Server").InnerXml & ";database=" & doc.SelectSingleNode("/Root/Database").InnerXml &
+                If(Auth.ChildNodes(0).InnerXml = "SQL", ";uid=" & Auth.ChildNodes(1).InnerXml & ";pwd=" & Auth.ChildNodes(2).InnerXml,
+                   ";integrated security=SSPI;persist security info=False;Trusted_Connection=yes")
+        End If
+
         My.Application.DoEvents()
 
         ' Starts the Lockbox viewer blank at the value the 100% button uses.
@@ -327,7 +340,7 @@ Partial Public Class frmMain
             ShowLbxCouponImages(CouponIndex, 0, CDDrive)
         End If
     End Sub
-    Private Sub ImageAugment(sender As Object, e As EventArgs)
+    Private Sub ImageAugment(sender As Object, e As EventArgs) Handles btnARPCopy.Click, btnLbxCopy.Click
         frmImage.Show()
     End Sub
 

@@ -15,17 +15,6 @@ Partial Public Class frmMain
 
 #Region "Lockbox Search Tab"
 
-    Private Function SqlText(value As Object) As String
-        Return Convert.ToString(value).Replace("'", "''")
-    End Function
-
-    Private Function SqlNumber(value As Object) As String
-        If IsNumeric(value) Then
-            Return Convert.ToString(value).Trim()
-        End If
-        Return "NULL"
-    End Function
-
     Private Sub LbxAdvSearch()
         chkCO.Checked = False
         imgLBX2.View = Viscomsoft.Net.ImageViewer.ImageView.BestFit

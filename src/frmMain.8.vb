@@ -179,7 +179,7 @@ Partial Public Class frmMain
                 Dim XMLTest As New Xml.XmlDocument
                 ' lockbox.xml is stored encrypted and is decrypted into memory before it is
                 ' parsed.
-                Dim msFile As System.IO.MemoryStream = New IO.MemoryStream(key.EncryptOrDecryptStream(CDDrive & "lockbox.xml", key.CreateKey("<encryption-key>"), key.CreateIV("<encryption-iv>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+                Dim msFile As System.IO.MemoryStream = New IO.MemoryStream(key.EncryptOrDecryptStream(CDDrive & "lockbox.xml", key.CreateKey("ENCRYPTION_KEY"), key.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
                 Dim xr2 As New StreamReader(msFile)
                 XMLTest.LoadXml(xr2.ReadToEnd)
                 xr2.Close()
@@ -199,7 +199,7 @@ Partial Public Class frmMain
                         Proceed = False
                     End If
                     Application.DoEvents()
-                    msFile = New IO.MemoryStream(key.EncryptOrDecryptStream(CDDrive & "lockbox.xml", key.CreateKey("<encryption-key>"), key.CreateIV("<encryption-iv>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+                    msFile = New IO.MemoryStream(key.EncryptOrDecryptStream(CDDrive & "lockbox.xml", key.CreateKey("ENCRYPTION_KEY"), key.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
                     xr2 = New StreamReader(msFile)
                     XMLTest.LoadXml(xr2.ReadToEnd)
                     CheckCD = XMLTest.GetElementsByTagName("CD").Item(0).InnerXml
@@ -539,6 +539,39 @@ Partial Public Class frmMain
         ' both queries return nothing.
         cboLbxAccounts.SelectedIndex = 0
         ' True when either query returned at least one lockbox.
+        Return blnRecordsists
+    End Function
+
+    ''' <summary>
+    ''' The ARP counterpart of GetLbxFromDB: fills cboARPAccounts with the user's accounts, or with
+    ''' every distinct DDA Account in ARP_Data when none are assigned. Item 0 means no account filter.
+    ''' </summary>
+    Public Function GetDDAFromDB() As Boolean
+        Dim DBConn As New clsDBconn
+        Dim blnRecordsists As Boolean
+        Dim ds As DataSet
+
+        cboARPAccounts.Items.Clear()
+        cboARPAccounts.Items.Add("All Available Accounts")
+        For Each SQLString As String In {"SELECT accounts FROM User_Accounts WHERE user_id = '" & Replace(UserName, "'", "''") & "' ORDER BY id",
+                                         "SELECT DISTINCT (field_value) FROM ARP_Data WHERE field_name = 'DDA Account'"}
+            If SQLLocation = "Local" Then
+                ds = DBConn.SQL_CE_Data_Reader(SQLString, "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=<database-password>;SSCE:Max Database Size=4091")
+            ElseIf SQLLocation = "Demo" Then
+                ds = DBConn.SQL_CE_Data_Reader(SQLString, "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=<database-password>;SSCE:Max Database Size=4091")
+            Else
+                ds = DBConn.SQL_Data_Reader(SQLString, SQLConnectionString)
+            End If
+            Dim DrDDA As DataTableReader = ds.CreateDataReader
+            While DrDDA.Read
+                blnRecordsists = True
+                cboARPAccounts.Items.Add(DrDDA.GetString(0))
+            End While
+            DrDDA.Close()
+            If blnRecordsists Then Exit For
+        Next
+
+        cboARPAccounts.SelectedIndex = 0
         Return blnRecordsists
     End Function
 

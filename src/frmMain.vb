@@ -81,21 +81,11 @@ Partial Public Class frmMain
     Private Lockbox_Accounts_SQL As String
     Private ARP_Accounts_SQL As Object
     Private User_Pass As String
-    ''' <summary>
-    ''' An auto-implemented Boolean property, so it reads False until it is set.
-    ''' </summary>
-    Private Property InteruptLoading As Boolean
     'Add a collection of both the check and coupon filenames to toggle hiding the extensions.
     ''' <summary>
     ''' A Boolean field that starts as False.
     ''' </summary>
     Private LoadingGrid As Boolean
 #End Region
-
-    ''' <summary>
-    ''' CurrentCD starts at 0 and CDDrive starts as Nothing until they are set.
-    ''' </summary>
-    Private Property CurrentCD As Integer
-    Private Property CDDrive As String
 
 End Class

@@ -247,6 +247,16 @@ Namespace My.Resources
         '''<summary>
         '''  Looks up a localized resource of type System.Drawing.Bitmap.
         '''</summary>
+        Friend ReadOnly Property obverex_2019() As System.Drawing.Bitmap
+            Get
+                Dim obj As Object = ResourceManager.GetObject("obverex_2019", resourceCulture)
+                Return CType(obj,System.Drawing.Bitmap)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized resource of type System.Drawing.Bitmap.
+        '''</summary>
         Friend ReadOnly Property Print24() As System.Drawing.Bitmap
             Get
                 Dim obj As Object = ResourceManager.GetObject("Print24", resourceCulture)
