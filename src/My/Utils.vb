@@ -7,10 +7,16 @@ Namespace My
             If My.Application.IsNetworkDeployed Then
                 ' Click-once installs keep writable data apart from program files, so the
                 ' deployment data folder is used only when network deployed.
-                Return System.Deployment.Application.ApplicationDeployment.CurrentDeployment.DataDirectory
+                Return DeploymentDataDirectory()
             Else
                 Return My.Application.Info.DirectoryPath
             End If
+        End Function
+
+        ' Apart from GetDataDirectory, so that the ClickOnce type (which Mono's System.Deployment
+        ' lacks) is loaded only when network deployed.
+        Private Function DeploymentDataDirectory() As String
+            Return System.Deployment.Application.ApplicationDeployment.CurrentDeployment.DataDirectory
         End Function
 
         Public Sub ExceptionLog(ex As Exception)
