@@ -6,6 +6,9 @@ Imports ARP_Viewer
 ' (My.Forms is kept per thread), answering each MessageBox that the code shows on the way.
 Module TestSupport
     Public Answered As New List(Of String)
+    ' The button (its text without "&") that the next MessageBoxes are answered with; Nothing
+    ' takes the box's default button.
+    Public AnswerWith As String
     Public ReadOnly DataDir As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)
 
     Public ReadOnly Property Forms As ARP_Viewer.My.MyProject.MyForms
@@ -42,8 +45,10 @@ Module TestSupport
     Private Sub AnswerMessageBoxes()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" Then
-                Answered.Add(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & f.Text)
-                f.AcceptButton.PerformClick()
+                Answered.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                Dim choice = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = AnswerWith)
+                If choice Is Nothing Then choice = CType(f.AcceptButton, Button)
+                choice.PerformClick()
             End If
         Next
     End Sub
@@ -55,6 +60,44 @@ Module TestSupport
         Catch ex As TargetInvocationException
             Throw ex.InnerException
         End Try
+    End Function
+
+    ' Copies of the empty database files as shipped, put back by FreshDatabases before a test
+    ' that registers or changes data, so that tests don't see each other's rows.
+    Public Sub FreshDatabases()
+        Dim pristine = Path.Combine(DataDir, "pristine")
+        For Each name In {"ARP.sdf", "Lockbox.sdf", "Demo.sdf"}
+            If Not File.Exists(Path.Combine(pristine, name)) Then
+                Directory.CreateDirectory(pristine)
+                File.Copy(Path.Combine(DataDir, name), Path.Combine(pristine, name))
+            End If
+            File.Copy(Path.Combine(pristine, name), Path.Combine(DataDir, name), True)
+        Next
+        If Directory.Exists(Path.Combine(DataDir, "Extract")) Then Directory.Delete(Path.Combine(DataDir, "Extract"), True)
+    End Sub
+
+    ' Shows frmMain as the program does and answers its login dialog; returns once frmMain_Shown
+    ' has finished (the status bar names the user). Runs on the test's STA thread.
+    Public Function Login(user As String, password As String) As ARP_Viewer.frmMain
+        Dim main = Forms.frmMain
+        Dim fill As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler fill.Tick, Sub()
+                                  Dim dlg = Application.OpenForms.OfType(Of ARP_Viewer.frmLogin).FirstOrDefault(Function(f) f.Visible)
+                                  If dlg Is Nothing Then Return
+                                  fill.Stop()
+                                  dlg.txtUsername.Text = user
+                                  dlg.txtPassword.Text = password
+                                  dlg.OK.PerformClick()
+                              End Sub
+        fill.Start()
+        main.Show()
+        Dim until = Date.Now.AddSeconds(60)
+        Do While Not main.ssLoggedIn.Text.StartsWith("Current User") AndAlso Date.Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        fill.Dispose()
+        Return main
     End Function
 
     Public Sub Click(form As Object, handler As String)
