@@ -425,7 +425,7 @@ Public Class frmExport
                 Do While reader.Read
                     'Get data fields
                     'Build the SQL string depending on the connection type
-                    kstr = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader.GetInt32(0) & "' ORDER BY doc_type,Data.id"
+                    kstr = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader(0) & "' ORDER BY doc_type,Data.id"
                     'Create StringBuilder to append item values
                     Dim sb As New System.Text.StringBuilder()
                     If frmMain.SQLLocation = "Local" Then
@@ -479,7 +479,7 @@ Public Class frmExport
                     ElseIf frmMain.SQLLocation = "Demo" Then
                         ' Demo builds its own query text; Local and central use the text built
                         ' before the branch.
-                        kstr = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY doc_type,Data.id"
+                        kstr = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader(0) & "' ORDER BY doc_type,Data.id"
                         Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                         cn2.Open()
                         Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
@@ -899,7 +899,7 @@ Public Class frmExport
                         End While
                         dr.Close()
                     ElseIf frmMain.SQLLocation = "Demo" Then
-                        kstr = "SELECT field_name,field_value FROM ARP_Data WHERE doc_id = '" & reader.GetInt32(0) & "' ORDER BY id"
+                        kstr = "SELECT field_name,field_value FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
                         Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                         cn2.Open()
                         Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
@@ -1177,9 +1177,8 @@ Public Class frmExport
                         End While
                         dr.Close()
                     ElseIf frmMain.SQLLocation = "Demo" Then
-                        ' Demo rebuilds the query with the id read as Int32. Local and central use
-                        ' the Int64 text above.
-                        kstr = "SELECT field_value, field_name FROM ARP_Data WHERE doc_id = '" & reader.GetInt32(0) & "' ORDER BY id"
+                        ' Demo rebuilds the same query text.
+                        kstr = "SELECT field_value, field_name FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
                         Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                         cn2.Open()
                         Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
@@ -1351,9 +1350,6 @@ Public Class frmExport
                     End While
                     dr.Close()
                 ElseIf frmMain.SQLLocation = "Demo" Then
-                    ' The Demo query matches on ARP_Item.trans_id and returns only items whose
-                    ' doc_type is 'Paid'. The shared query above matches on ARP_Item.id.
-                    kstr = "SELECT field_value, field_name FROM ARP_Data INNER JOIN ARP_Item ON ARP_Data.trans_id = ARP_Item.trans_id AND ARP_Data.doc_id = ARP_Item.id WHERE ARP_Item.trans_id = @trans_id AND ARP_Item.doc_type = 'Paid' ORDER BY ARP_Data.id"
                     Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                     cn2.Open()
                     Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)

@@ -70,7 +70,7 @@ Partial Public Class frmMain
             SearchString.Append("(doc_id IN (SELECT doc_id FROM ARP_Data WHERE ")
             ' Pads the account to 14 digits, which still parses as the same number. For example
             ' "12345" becomes "00000000012345" and compares equal to 12345.
-            SearchString.Append("((field_name = 'DDA Account') AND " & "(number_value = " & SqlNumber(cboARPAccounts.Text.PadLeft(14, "0")) & ")")
+            SearchString.Append("((field_name = 'DDA Account') AND " & "(number_value = " & SqlNumber(cboARPAccounts.Text.PadLeft(14, "0")) & "))")
             SearchString.Append(")) AND ")
         End If
 
@@ -216,7 +216,7 @@ Partial Public Class frmMain
         SearchString.Append(ARPAccountsSQL)
         If cboARPAccounts.SelectedIndex > 0 Then
             SearchString.Append("(doc_id IN (SELECT doc_id FROM ARP_Data WHERE ")
-            SearchString.Append("((field_name = 'DDA Account') AND " & "(number_value = " & SqlNumber(cboARPAccounts.Text.PadLeft(14, "0")) & ")")
+            SearchString.Append("((field_name = 'DDA Account') AND " & "(number_value = " & SqlNumber(cboARPAccounts.Text.PadLeft(14, "0")) & "))")
             SearchString.Append(")) AND ")
         End If
 

@@ -305,20 +305,23 @@ Partial Public Class frmMain
     ' NEXT AND PREVIOUS BUTTONS
     Private Sub NextImage_Click(sender As Object, e As EventArgs) Handles btnARPNextImage.Click, btnLbxNextImage.Click
         ' Indexes are 1-based and stop at CheckCol.Count or CouponCol.Count. Moving to another
-        ' item always opens it on side 0, whatever side was showing.
+        ' item always opens it on side 0, whatever side was showing, and Flip goes on from there.
         If ActiveImage = 1 Then
             If CheckCol.Count = CheckIndex Then Exit Sub
             CheckIndex = CShort(CheckIndex + 1)
+            CheckSide = 0
             ShowARPCheckImages(CheckIndex, 0, CDDrive)
 
         ElseIf ActiveImage = 3 Then
             If CheckCol.Count = CheckIndex Then Exit Sub
             CheckIndex = CShort(CheckIndex + 1)
+            CheckSide = 0
             ShowLbxCheckImages(CheckIndex, 0, CDDrive)
 
         ElseIf ActiveImage = 4 Then
             If CouponCol.Count = CouponIndex Then Exit Sub
             CouponIndex = CShort(CouponIndex + 1)
+            CouponSide = 0
             ShowLbxCouponImages(CouponIndex, 0, CDDrive)
         End If
     End Sub
@@ -327,16 +330,19 @@ Partial Public Class frmMain
             ' Index 1 is the first item, so Previous stops there rather than going to 0.
             If CheckIndex = 1 Then Exit Sub
             CheckIndex = CShort(CheckIndex - 1)
+            CheckSide = 0
             ShowARPCheckImages(CheckIndex, 0, CDDrive)
 
         ElseIf ActiveImage = 3 Then
             If CheckIndex = 1 Then Exit Sub
             CheckIndex = CShort(CheckIndex - 1)
+            CheckSide = 0
             ShowLbxCheckImages(CheckIndex, 0, CDDrive)
 
         ElseIf ActiveImage = 4 Then
             If CouponIndex = 1 Then Exit Sub
             CouponIndex = CShort(CouponIndex - 1)
+            CouponSide = 0
             ShowLbxCouponImages(CouponIndex, 0, CDDrive)
         End If
     End Sub

@@ -86,6 +86,9 @@ Public Class frmNewPassword
             If frmAdmin.DataBase = "Local" Then
                 ConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
                 DS = DB.SQL_CE_Data_Reader(SQLstring, ConnString)
+            ElseIf frmAdmin.DataBase = "Demo" Then
+                ConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+                DS = DB.SQL_CE_Data_Reader(SQLstring, ConnString)
             Else
                 ConnString = frmMain.SQLConnectionString
                 DS = DB.SQL_Data_Reader(SQLstring, ConnString)

@@ -58,6 +58,7 @@ Module CdMaker
         enc.EncryptOrDecryptFile(Path.Combine(folder, "plain.xml"), Path.Combine(folder, kind & ".xml"), key, iv, clsEncrypt.CryptoAction.ActionEncrypt)
         File.Delete(Path.Combine(folder, "plain.xml"))
         Dim zip = Path.Combine(DataDir, "cds", kind & "." & cd & "." & made & ".zip")
+        File.Delete(zip)
         ZipFile.CreateFromDirectory(folder, zip)
         Return zip
     End Function

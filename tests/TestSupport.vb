@@ -29,8 +29,12 @@ Module TestSupport
                                     failure = ex
                                 Finally
                                     closer.Dispose()
+                                    ' Forms are disposed here, on their thread: Mono's finalizer thread can't.
                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                         f.Dispose()
+                                    Next
+                                    For Each field In GetType(ARP_Viewer.My.MyProject.MyForms).GetFields(BindingFlags.Instance Or BindingFlags.Public)
+                                        TryCast(field.GetValue(Forms), Form)?.Dispose()
                                     Next
                                 End Try
                             End Sub)

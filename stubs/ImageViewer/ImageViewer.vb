@@ -111,6 +111,8 @@ Namespace Viscomsoft.Net.ImageViewer
         Public Sub Rotate90()
             If img Is Nothing Then Return
             img.RotateFlip(RotateFlipType.Rotate90FlipNone)
+            FileWith = img.Width
+            FileHeight = img.Height
             Zoom()
         End Sub
 
