@@ -50,15 +50,16 @@ Public Class frmAccounts
         If dgvAccounts.Rows(e.RowIndex).Cells(0).Value <> "" Then
             Call UpdateAccounts()
             Dim userAccess As New UserAccess
-            ' This reloads after UpdateAccounts so it reads the rewritten rows.
-            frmMain.ARPAccountsSQL = userAccess.ARPAccounts(frmAdmin.UserName)
+            ' This reloads after UpdateAccounts so it reads the rewritten rows, for the user logged in.
+            If frmAdmin.UserName = frmMain.UserName Then frmMain.ARPAccountsSQL = userAccess.ARPAccounts(frmAdmin.UserName)
         End If
     End Sub
 
     Private Sub dgvAccounts_UserDeletedRow(sender As Object, e As DataGridViewRowEventArgs) Handles dgvAccounts.UserDeletedRow
+        If e.Row.IsNewRow Then Exit Sub
         Call UpdateAccounts()
         Dim userAccess As New UserAccess
-        frmMain.ARPAccountsSQL = userAccess.ARPAccounts(frmAdmin.UserName)
+        If frmAdmin.UserName = frmMain.UserName Then frmMain.ARPAccountsSQL = userAccess.ARPAccounts(frmAdmin.UserName)
     End Sub
     ''' <summary>
     ''' Every row for the user is deleted and then re-inserted from the grid, so the delete has to
@@ -113,6 +114,6 @@ Public Class frmAccounts
         End If
 
         ' Runs only after all inserts, so the account filter is refreshed from the final list.
-        Call frmMain.GetDDAFromDB()
+        If frmAdmin.UserName = frmMain.UserName Then Call frmMain.GetDDAFromDB()
     End Sub
 End Class

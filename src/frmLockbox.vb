@@ -43,12 +43,13 @@ Public Class frmLockbox
     End Sub
 
     Private Sub dgvLockboxes_UserDeletedRow(sender As Object, e As DataGridViewRowEventArgs) Handles dgvLockboxes.UserDeletedRow
+        If e.Row.IsNewRow Then Exit Sub
         Call UpdateLockboxes()
     End Sub
 
     ''' <summary>
     ''' Every row for the user is deleted and then re-inserted from the grid; then the lockbox
-    ''' filter and the main form's lockbox list are read again.
+    ''' filter and the main form's lockbox list are read again when the user is the one logged in.
     ''' </summary>
     Private Sub UpdateLockboxes()
         Dim frmDBConnString As String
@@ -72,6 +73,7 @@ Public Class frmLockbox
             End If
         Next
 
+        If frmAdmin.UserName <> frmMain.UserName Then Exit Sub
         Dim userAccess As New UserAccess
         frmMain.LockboxAccountsSQL = userAccess.LockboxAccounts(frmAdmin.UserName)
         Call frmMain.GetLbxFromDB()

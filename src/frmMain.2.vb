@@ -426,9 +426,9 @@ Partial Public Class frmMain
 
         Dim DR As DataTableReader = ds.CreateDataReader
 
-        ' The end bound is evaluated once, so this removes ColumnCount - 4 columns at index 3.
-        ' That keeps the first three columns and the last one. For example, 10 columns leave 4.
-        For c As Integer = 3 To Me.dgvARPItems.ColumnCount - 2
+        ' The end bound is evaluated once, so this removes ColumnCount - 3 columns at index 3.
+        ' That keeps the first three columns. For example, 10 columns leave 3.
+        For c As Integer = 3 To Me.dgvARPItems.ColumnCount - 1
             Me.dgvARPItems.Columns.RemoveAt(3)
         Next
 

@@ -7,6 +7,7 @@ Partial Public Class frmMain
 
     ' Handles the loading of the program
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.ShowInTaskbar = True
         AddHandler currentDomain.UnhandledException, AddressOf MYExnHandler
         AddHandler System.Windows.Forms.Application.ThreadException, AddressOf MYThreadHandler
         ' LastUsedApp is stored as text and must convert to 0 (Lockbox) or 1 (ARP). An empty value
@@ -110,7 +111,6 @@ Partial Public Class frmMain
                 ssLoggedIn.Text = "Current User: " & UserName
 
                 My.Application.DoEvents()
-                Me.ShowInTaskbar = True
                 Me.WindowState = FormWindowState.Maximized
                 ssInfo.Text = "Ready"
                 ' The focused amount box follows CurrentApp, which was set from LastUsedApp in

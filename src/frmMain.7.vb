@@ -205,7 +205,7 @@ Partial Public Class frmMain
 
         If chkCO.Checked = True And chkLbxDateSearch.Checked = False And cboLbxAccounts.SelectedIndex = 0 Then
             sql = New StringBuilder
-            sql.Append("SELECT DISTINCT trans_id FROM Data     ")
+            sql.Append("SELECT DISTINCT trans_id FROM Data " & If(LockboxAccountsSQL = "", "     ", "WHERE "))
         End If
         sql.Append(LockboxAccountsSQL)
         If cboLbxAccounts.SelectedIndex > 0 Then

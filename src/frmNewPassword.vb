@@ -9,10 +9,10 @@ Public Class frmNewPassword
         SQLstring = "SELECT password FROM Users WHERE user_name = '" & Replace(frmAdmin.UserName, "'", "''") & "'"
         Dim DB As New clsDBconn
         Dim DS As DataSet
-        If frmMain.SQLLocation = "Local" Then
+        If frmAdmin.DataBase = "Local" Then
             ConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
             DS = DB.SQL_CE_Data_Reader(SQLstring, ConnString)
-        ElseIf frmMain.SQLLocation = "Demo" Then
+        ElseIf frmAdmin.DataBase = "Demo" Then
             ConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
             DS = DB.SQL_CE_Data_Reader(SQLstring, ConnString)
         Else
@@ -62,10 +62,10 @@ Public Class frmNewPassword
 
 
         SQLstring = "UPDATE Users SET password = '" & Replace(txtPass1.Text, "'", "''") & "' WHERE user_name = '" & Replace(frmAdmin.UserName, "'", "''") & "'"
-        If frmMain.SQLLocation = "Local" Then
+        If frmAdmin.DataBase = "Local" Then
             ConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
             DB.SQL_CE_Execute(SQLstring, ConnString)
-        ElseIf frmMain.SQLLocation = "Demo" Then
+        ElseIf frmAdmin.DataBase = "Demo" Then
             ConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
             DS = DB.SQL_CE_Data_Reader(SQLstring, ConnString)
         Else

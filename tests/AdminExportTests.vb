@@ -107,10 +107,7 @@ Public Class AdminExportTests
                                                 Next
                                             End Sub
                         ok.Start()
-                        Try
-                            Click(x, "Button1_Click")
-                        Catch ex As FileNotFoundException ' Shell("explorer ...") after the file is written: Windows only
-                        End Try
+                        Click(x, "Button1_Click")
                         ok.Dispose()
                         written(fmt.Name & " " & src.Name) = String.Join("|", Directory.GetFiles(x.fbd.SelectedPath).OrderBy(Function(f) f).Select(Function(f) Path.GetFileName(f) & "=" & File.ReadAllText(f)))
                     Next
@@ -211,6 +208,41 @@ Public Class AdminExportTests
                                                    End Sub, Sub() Click(main, "Password_Change"))
                End Sub)
         Assert.False(oldBox)
+    End Sub
+
+    ' From the Admin code's frmAdmin (nobody logged in), the Accounts, Lockboxes and Change Password
+    ' columns store a user's lists and password; a list opened again keeps its rows (Mono's grid
+    ' raises UserDeletedRow for its new row as the dialog is made).
+    <Fact>
+    Public Sub AdminCodeStoresUsersListsAndPassword()
+        Dim lists As String = Nothing
+        RunSta(Sub()
+                   Fresh()
+                   AdminCode(Sub(a)
+                                 AddUser(a, "erin", "secret12")
+                                 Dim column = Sub(c As Integer) CallPrivate(a, "dgvUsers_CellClick", a.dgvUsers, New DataGridViewCellEventArgs(c, 0))
+                                 Dialog(Forms.frmAccounts, Sub(f)
+                                                               f.dgvAccounts.Rows.Add("12345678")
+                                                               CallPrivate(f, "dgvAccounts_CellEndEdit", f.dgvAccounts, New DataGridViewCellEventArgs(0, 0))
+                                                               f.Close()
+                                                           End Sub, Sub() column(5))
+                                 Dialog(Forms.frmLockbox, Sub(f)
+                                                              f.dgvLockboxes.Rows.Add("7001")
+                                                              CallPrivate(f, "dgvLockboxes_CellEndEdit", f.dgvLockboxes, New DataGridViewCellEventArgs(0, 0))
+                                                              f.Close()
+                                                          End Sub, Sub() column(6))
+                                 Dialog(Forms.frmNewPassword, Sub(p)
+                                                                  p.txtOldPassword.Text = "secret12" : p.txtPass1.Text = "newpass34" : p.txtPass2.Text = "newpass34"
+                                                                  Click(p, "btnAddUser_Click")
+                                                              End Sub, Sub() column(7))
+                                 Dialog(Forms.frmAccounts, Sub(f) f.Close(), Sub() column(5))
+                                 Dialog(Forms.frmLockbox, Sub(f) f.Close(), Sub() column(6))
+                             End Sub)
+                   Dim main = Login("erin", "newpass34")
+                   lists = String.Join(",", main.cboARPAccounts.Items.Cast(Of Object)) & "|" & String.Join(",", main.cboLbxAccounts.Items.Cast(Of Object))
+               End Sub)
+        Assert.Equal("All Available Accounts,12345678|All Available Lockboxes,7001", lists)
+        Assert.Equal({"Password Updated: OK"}, Answered)
     End Sub
 
     <Fact>

@@ -62,7 +62,8 @@ Public Class ArpTabTests
                    Dim main = LoggedInWithArpCd()
                    RegisterZip(main, "lockbox", MakeCd("lockbox", 42, "ACME",
                        New TestDoc With {.Trans = "T1", .DocType = "Check", .Fields = New Dictionary(Of String, String) From {{"Check Amount", "100.00"}, {"Lockbox Number", "7001"}}},
-                       New TestDoc With {.Trans = "T2", .DocType = "Check", .Fields = New Dictionary(Of String, String) From {{"Check Amount", "200.00"}, {"Lockbox Number", "7002"}}}))
+                       New TestDoc With {.Trans = "T2", .DocType = "Check", .Fields = New Dictionary(Of String, String) From {{"Check Amount", "200.00"}, {"Lockbox Number", "7002"}}},
+                       New TestDoc With {.Trans = "T3", .DocType = "Coupon", .Fields = New Dictionary(Of String, String) From {{"Coupon Amount", "50.00"}, {"Lockbox Number", "7002"}}}))
                    Forms.frmAdmin.UserName = "ann" : Forms.frmAdmin.DataBase = "Local"
                    Dim lbx = Forms.frmLockbox
                    lbx.Show()
@@ -72,6 +73,19 @@ Public Class ArpTabTests
                    main.txtLbxLowAmount.Text = "1" : main.txtLbxHighAmount.Text = "5000"
                    Click(main, "btnLbxSearch_Click")
                    Assert.Equal({"T2"}, main.dgvLbxItems.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                   ' Another user's lockboxes, edited while she is logged in, leave her own limit.
+                   Forms.frmAdmin.UserName = "bob"
+                   lbx.dgvLockboxes.Rows(0).Cells(0).Value = "7001"
+                   CallPrivate(lbx, "dgvLockboxes_CellEndEdit", lbx.dgvLockboxes, New DataGridViewCellEventArgs(0, 0))
+                   Click(main, "btnLbxSearch_Click")
+                   Assert.Equal({"T2"}, main.dgvLbxItems.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                   Forms.frmAdmin.UserName = "ann"
+                   ' Correspondence only (items without a check) keeps to her lockboxes.
+                   main.chkCO.Checked = True
+                   Click(main, "btnLbxSearch_Click")
+                   Assert.Equal({"T3"}, main.dgvLbxItems.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                   main.chkCO.Checked = False
+                   main.txtLbxLowAmount.Text = "1" : main.txtLbxHighAmount.Text = "5000"
 
                    ' Deleting the user's last lockbox lifts the limit.
                    lbx.dgvLockboxes.Rows.RemoveAt(0)

@@ -81,6 +81,10 @@ Public Class LocalDemoTests
                    main.txtARPLowAmount.Text = "75.25"
                    CallPrivate(main, "ARPSearch")
                    Assert.Equal(1, main.dgvARPItems.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                   ' A second ARP CD reloads the result columns: each field once.
+                   RegisterZip(main, "arp", ArpCd(23, Code(location)))
+                   Dim names = main.dgvARPItems.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name)
+                   Assert.Equal(names.Distinct(), names)
                End Sub)
     End Sub
 

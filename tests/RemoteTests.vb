@@ -182,10 +182,7 @@ Public Class RemoteTests
                                   Next
                               End Sub
         pick.Start()
-        Try
-            Click(exp, "Button1_Click")
-        Catch ex As FileNotFoundException ' Shell("explorer ...") once the file is written: Windows only
-        End Try
+        Click(exp, "Button1_Click")
         pick.Dispose()
         exp.Close()
     End Sub
