@@ -10,20 +10,25 @@ Public Class frmLbxPrint
     ''' </summary>
     Private Sub btnCreateTIF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateTIF.Click
         btnCreateTIF.Enabled = False
-        If rbCD.Checked = True Then
-            GetImagesFromCD("")
-        ElseIf rbSearch.Checked = True Then
-            GetLbxImagesFromSearch()
-        ElseIf rbFile.Checked = True Then
-            frmMain.ssInfo.Text = "Extracting Zip File..."
-            ' Extracted files go under the data directory's Extract folder. The trailing backslash
-            ' matters because GetImagesFromCD appends file names directly to the folder path.
-            If frmMain.ExtractZipFile("") = True Then
-                GetImagesFromCD(My.Utils.GetDataDirectory() & "\Extract\")
+        Try
+            If rbCD.Checked = True Then
+                GetImagesFromCD("")
+            ElseIf rbSearch.Checked = True Then
+                GetLbxImagesFromSearch()
+            ElseIf rbFile.Checked = True Then
+                frmMain.ssInfo.Text = "Extracting Zip File..."
+                ' Extracted files go under the data directory's Extract folder. The trailing backslash
+                ' matters because GetImagesFromCD appends file names directly to the folder path.
+                If frmMain.ExtractZipFile("") = True Then
+                    GetImagesFromCD(My.Utils.GetDataDirectory() & "\Extract\")
+                End If
+                frmMain.ssInfo.Text = ""
             End If
-            frmMain.ssInfo.Text = ""
-        End If
-        btnCreateTIF.Enabled = True
+        Finally
+            ' Also after a failure, so that the dialog can print again.
+            btnCreateTIF.Enabled = True
+            frmMain.ssProgress.Visible = False
+        End Try
     End Sub
     
     ''' <summary>
@@ -273,160 +278,162 @@ Public Class frmLbxPrint
             If frmMain.SQLLocation = "Demo" Then
                 ' Demo reads the local Demo.sdf file. Every other location reached here uses the
                 ' server connection string.
-                Dim MySqlConnection As New System.Data.SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
-                MySqlConnection.Open()
-                Dim myCommand As New System.Data.SqlServerCe.SqlCeCommand(strSQL, MySqlConnection)
-                myCommand.Parameters.AddWithValue("@trans_id", CStr(lboxRow.Cells(0).Value & ""))
-                Dim imgReader As System.Data.SqlServerCe.SqlCeDataReader = myCommand.ExecuteReader()
-                Do While imgReader.Read()
-                    ' Column 0 is the front image bytes, column 1 the rear, column 2 the
-                    ' transaction id, column 3 the processed date.
-                    Dim myStream As System.IO.MemoryStream = New System.IO.MemoryStream(imgReader.GetSqlBinary(0))
-                    Dim imgFront As Image = Bitmap.FromStream(myStream)
-                    If imgFront.Height < 1000 Then
-                        If rbFront.Checked = True Then
-                            Select Case intDocCounter
-                                Case 1
-                                    lboxPage.DrawImage(imgFront, 1, 0.5, 6.5, 3)
-                                    ' In this path captions sit 0.05 inch below each image, for
-                                    ' example 0.5 + 3 + 0.05 = 3.55, not the 0.25 used for CD
-                                    ' images.
-                                    lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 3.55, 2, 0.15)
-                                    lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 3.55, 2, 0.15)
-                                    ' The batch comes from the grid's "Batch Number" column, not
-                                    ' from the query.
-                                    lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 3.55, 2, 0.15)
-                                Case 2
-                                    lboxPage.DrawImage(imgFront, 1, 4, 6.5, 3)
-                                    lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 7.05, 2, 0.15)
-                                    lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 7.05, 2, 0.15)
-                                    lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 7.05, 2, 0.15)
-                                Case 3
-                                    lboxPage.DrawImage(imgFront, 1, 7.5, 6.5, 3)
-                                    lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
-                                    lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
-                                    lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
-                            End Select
-                            intDocCounter += 1
-                            ' This follows the same three-slot rule as the CD path. A page is
-                            ' added after slot 3 and the counter returns to 1.
-                            If intDocCounter > 3 Then
+                Using MySqlConnection As New System.Data.SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
+                    MySqlConnection.Open()
+                    Dim myCommand As New System.Data.SqlServerCe.SqlCeCommand(strSQL, MySqlConnection)
+                    myCommand.Parameters.AddWithValue("@trans_id", CStr(lboxRow.Cells(0).Value & ""))
+                    Dim imgReader As System.Data.SqlServerCe.SqlCeDataReader = myCommand.ExecuteReader()
+                    Do While imgReader.Read()
+                        ' Column 0 is the front image bytes, column 1 the rear, column 2 the
+                        ' transaction id, column 3 the processed date.
+                        Dim myStream As System.IO.MemoryStream = New System.IO.MemoryStream(imgReader.GetSqlBinary(0))
+                        Dim imgFront As Image = Bitmap.FromStream(myStream)
+                        If imgFront.Height < 1000 Then
+                            If rbFront.Checked = True Then
+                                Select Case intDocCounter
+                                    Case 1
+                                        lboxPage.DrawImage(imgFront, 1, 0.5, 6.5, 3)
+                                        ' In this path captions sit 0.05 inch below each image, for
+                                        ' example 0.5 + 3 + 0.05 = 3.55, not the 0.25 used for CD
+                                        ' images.
+                                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 3.55, 2, 0.15)
+                                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 3.55, 2, 0.15)
+                                        ' The batch comes from the grid's "Batch Number" column, not
+                                        ' from the query.
+                                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 3.55, 2, 0.15)
+                                    Case 2
+                                        lboxPage.DrawImage(imgFront, 1, 4, 6.5, 3)
+                                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 7.05, 2, 0.15)
+                                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 7.05, 2, 0.15)
+                                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 7.05, 2, 0.15)
+                                    Case 3
+                                        lboxPage.DrawImage(imgFront, 1, 7.5, 6.5, 3)
+                                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
+                                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
+                                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
+                                End Select
+                                intDocCounter += 1
+                                ' This follows the same three-slot rule as the CD path. A page is
+                                ' added after slot 3 and the counter returns to 1.
+                                If intDocCounter > 3 Then
+                                    lboxReport.Document.Pages.Add(lboxPage)
+                                    lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                                    intDocCounter = 1
+                                End If
+                            Else
+                                lboxPage.DrawImage(imgFront, 1, 1, 6.5, 3)
+                                lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 4.05, 2, 0.15)
+                                lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 4.05, 2, 0.15)
+                                lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 4.05, 2, 0.15)
+                                Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
+                                lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 5, 6.5, 3)
+                                lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 8.05, 2, 0.15)
+                                lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 8.05, 2, 0.15)
+                                lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 8.05, 2, 0.15)
+                                lboxReport.Document.Pages.Add(lboxPage)
+                                lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                            End If
+                        Else
+                            ' A pending partial three-up page is added before the full-page image, as
+                            ' in the CD path.
+                            If intDocCounter > 1 Then
                                 lboxReport.Document.Pages.Add(lboxPage)
                                 lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
                                 intDocCounter = 1
                             End If
-                        Else
-                            lboxPage.DrawImage(imgFront, 1, 1, 6.5, 3)
-                            lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 4.05, 2, 0.15)
-                            lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 4.05, 2, 0.15)
-                            lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 4.05, 2, 0.15)
-                            Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
-                            lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 5, 6.5, 3)
-                            lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 8.05, 2, 0.15)
-                            lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 8.05, 2, 0.15)
-                            lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 8.05, 2, 0.15)
-                            lboxReport.Document.Pages.Add(lboxPage)
-                            lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
-                        End If
-                    Else
-                        ' A pending partial three-up page is added before the full-page image, as
-                        ' in the CD path.
-                        If intDocCounter > 1 Then
-                            lboxReport.Document.Pages.Add(lboxPage)
-                            lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
-                            intDocCounter = 1
-                        End If
-                        lboxPage.DrawImage(imgFront, 1, 0, 8.5, 10.5)
-                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
-                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
-                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
-                        lboxReport.Document.Pages.Add(lboxPage)
-                        lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
-                        If rbBack.Checked = True Then
-                            Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
-                            lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 0, 8.5, 10.5)
+                            lboxPage.DrawImage(imgFront, 1, 0, 8.5, 10.5)
                             lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
                             lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
                             lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
                             lboxReport.Document.Pages.Add(lboxPage)
                             lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                            If rbBack.Checked = True Then
+                                Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
+                                lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 0, 8.5, 10.5)
+                                lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
+                                lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
+                                lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
+                                lboxReport.Document.Pages.Add(lboxPage)
+                                lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                            End If
                         End If
-                    End If
-                Loop
-                imgReader.Close()
-                MySqlConnection.Close()
+                    Loop
+                    imgReader.Close()
+                    MySqlConnection.Close()
+                End Using
             Else
-                Dim MySqlConnection As New System.Data.SqlClient.SqlConnection(frmMain.SQLConnectionString)
-                MySqlConnection.Open()
-                Dim myCommand As New System.Data.SqlClient.SqlCommand(strSQL, MySqlConnection)
-                myCommand.Parameters.AddWithValue("@trans_id", CStr(lboxRow.Cells(0).Value & ""))
-                Dim imgReader As System.Data.SqlClient.SqlDataReader = myCommand.ExecuteReader()
-                Do While imgReader.Read()
-                    Dim myStream As System.IO.MemoryStream = New System.IO.MemoryStream(imgReader.GetSqlBinary(0))
-                    Dim imgFront As Image = Bitmap.FromStream(myStream)
-                    If imgFront.Height < 1000 Then
-                        If rbFront.Checked = True Then
-                            Select Case intDocCounter
-                                Case 1
-                                    lboxPage.DrawImage(imgFront, 1, 0.5, 6.5, 3)
-                                    lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 3.55, 2, 0.15)
-                                    lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 3.55, 2, 0.15)
-                                    lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 3.55, 2, 0.15)
-                                Case 2
-                                    lboxPage.DrawImage(imgFront, 1, 4, 6.5, 3)
-                                    lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 7.05, 2, 0.15)
-                                    lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 7.05, 2, 0.15)
-                                    lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 7.05, 2, 0.15)
-                                Case 3
-                                    lboxPage.DrawImage(imgFront, 1, 7.5, 6.5, 3)
-                                    lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
-                                    lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
-                                    lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
-                            End Select
-                            intDocCounter += 1
-                            If intDocCounter > 3 Then
+                Using MySqlConnection As New System.Data.SqlClient.SqlConnection(frmMain.SQLConnectionString)
+                    MySqlConnection.Open()
+                    Dim myCommand As New System.Data.SqlClient.SqlCommand(strSQL, MySqlConnection)
+                    myCommand.Parameters.AddWithValue("@trans_id", CStr(lboxRow.Cells(0).Value & ""))
+                    Dim imgReader As System.Data.SqlClient.SqlDataReader = myCommand.ExecuteReader()
+                    Do While imgReader.Read()
+                        Dim myStream As System.IO.MemoryStream = New System.IO.MemoryStream(imgReader.GetSqlBinary(0))
+                        Dim imgFront As Image = Bitmap.FromStream(myStream)
+                        If imgFront.Height < 1000 Then
+                            If rbFront.Checked = True Then
+                                Select Case intDocCounter
+                                    Case 1
+                                        lboxPage.DrawImage(imgFront, 1, 0.5, 6.5, 3)
+                                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 3.55, 2, 0.15)
+                                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 3.55, 2, 0.15)
+                                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 3.55, 2, 0.15)
+                                    Case 2
+                                        lboxPage.DrawImage(imgFront, 1, 4, 6.5, 3)
+                                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 7.05, 2, 0.15)
+                                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 7.05, 2, 0.15)
+                                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 7.05, 2, 0.15)
+                                    Case 3
+                                        lboxPage.DrawImage(imgFront, 1, 7.5, 6.5, 3)
+                                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
+                                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
+                                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
+                                End Select
+                                intDocCounter += 1
+                                If intDocCounter > 3 Then
+                                    lboxReport.Document.Pages.Add(lboxPage)
+                                    lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                                    intDocCounter = 1
+                                End If
+                            Else
+                                lboxPage.DrawImage(imgFront, 1, 1, 6.5, 3)
+                                lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 4.05, 2, 0.15)
+                                lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 4.05, 2, 0.15)
+                                lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 4.05, 2, 0.15)
+                                Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
+                                lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 5, 6.5, 3)
+                                lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 8.05, 2, 0.15)
+                                lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 8.05, 2, 0.15)
+                                lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 8.05, 2, 0.15)
+                                lboxReport.Document.Pages.Add(lboxPage)
+                                lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                            End If
+                        Else
+                            If intDocCounter > 1 Then
                                 lboxReport.Document.Pages.Add(lboxPage)
                                 lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
                                 intDocCounter = 1
                             End If
-                        Else
-                            lboxPage.DrawImage(imgFront, 1, 1, 6.5, 3)
-                            lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 4.05, 2, 0.15)
-                            lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 4.05, 2, 0.15)
-                            lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 4.05, 2, 0.15)
-                            Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
-                            lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 5, 6.5, 3)
-                            lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 8.05, 2, 0.15)
-                            lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 8.05, 2, 0.15)
-                            lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 8.05, 2, 0.15)
-                            lboxReport.Document.Pages.Add(lboxPage)
-                            lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
-                        End If
-                    Else
-                        If intDocCounter > 1 Then
-                            lboxReport.Document.Pages.Add(lboxPage)
-                            lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
-                            intDocCounter = 1
-                        End If
-                        lboxPage.DrawImage(imgFront, 1, 0, 8.5, 10.5)
-                        lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
-                        lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
-                        lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
-                        lboxReport.Document.Pages.Add(lboxPage)
-                        lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
-                        If rbBack.Checked = True Then
-                            Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
-                            lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 0, 8.5, 10.5)
+                            lboxPage.DrawImage(imgFront, 1, 0, 8.5, 10.5)
                             lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
                             lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
                             lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
                             lboxReport.Document.Pages.Add(lboxPage)
                             lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                            If rbBack.Checked = True Then
+                                Dim myRearStream As New System.IO.MemoryStream(imgReader.GetSqlBinary(1))
+                                lboxPage.DrawImage(Bitmap.FromStream(myRearStream), 1, 0, 8.5, 10.5)
+                                lboxPage.DrawText("Date Processed: " & imgReader.GetDateTime(3), 2, 10.55, 2, 0.15)
+                                lboxPage.DrawText("Transaction: " & imgReader.GetString(2).Substring(imgReader.GetString(2).Length - 4), 4, 10.55, 2, 0.15)
+                                lboxPage.DrawText("Batch: " & lboxRow.Cells("Batch Number").Value.ToString, 6, 10.55, 2, 0.15)
+                                lboxReport.Document.Pages.Add(lboxPage)
+                                lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
+                            End If
                         End If
-                    End If
-                Loop
-                imgReader.Close()
-                MySqlConnection.Close()
+                    Loop
+                    imgReader.Close()
+                    MySqlConnection.Close()
+                End Using
             End If
             frmMain.ssProgress.Value += 1
             My.Application.DoEvents()

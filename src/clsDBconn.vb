@@ -10,11 +10,12 @@ Public Class clsDBconn
         Return ds
     End Function
     Sub SQL_CE_Execute(ByVal sql As String, ByVal strCon As String)
-        Dim Conn As New SqlCeConnection(strCon)
-        Conn.Open()
-        Dim cmd As New SqlCeCommand(sql, Conn)
-        cmd.ExecuteNonQuery()
-        Conn.Close()
+        Using Conn As New SqlCeConnection(strCon)
+            Conn.Open()
+            Dim cmd As New SqlCeCommand(sql, Conn)
+            cmd.ExecuteNonQuery()
+            Conn.Close()
+        End Using
     End Sub
     Function SQL_CE_Execute_Scalar(sql As String, ByVal myConnection As SqlCeConnection) As Integer
         Dim Cmd As New SqlCeCommand(sql, myConnection)
@@ -26,6 +27,8 @@ Public Class clsDBconn
         Catch ex As Exception
             My.Utils.SqlError(sql)
             My.Utils.ExceptionLog(ex)
+            ' Logged, then handed on: the caller can't go on without the new row's identity.
+            Throw
         End Try
     End Function
     Sub SQL_CE_Execute_Connection_Open(ByVal sql As String, ByVal myConnection As SqlCeConnection)
@@ -43,12 +46,13 @@ Public Class clsDBconn
         Return ds
     End Function
     Sub SQL_Execute(ByVal sql As String, ByVal strCon As String)
-        Dim Conn As New SqlClient.SqlConnection(strCon)
-        Conn.Open()
-        Dim cmd As New SqlClient.SqlCommand(sql, Conn)
-        cmd.CommandTimeout = 6000
-        cmd.ExecuteNonQuery()
-        Conn.Close()
+        Using Conn As New SqlClient.SqlConnection(strCon)
+            Conn.Open()
+            Dim cmd As New SqlClient.SqlCommand(sql, Conn)
+            cmd.CommandTimeout = 6000
+            cmd.ExecuteNonQuery()
+            Conn.Close()
+        End Using
     End Sub
     Sub SQL_Execute_Connection_Open(ByVal sql As String, ByVal myConnection As SqlClient.SqlConnection)
         Dim Cmd As New SqlClient.SqlCommand(sql, myConnection)

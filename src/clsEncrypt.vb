@@ -136,7 +136,12 @@ Public Class clsEncrypt
 
 
         Catch ex As Exception
-
+            ' A failure (a missing file, or a wrong key's padding error) goes to the caller.
+            Throw
+        Finally
+            ' Closed on failure too, so that neither file stays locked.
+            fsInput?.Close()
+            fsOutput?.Close()
         End Try
 
     End Sub
@@ -145,50 +150,56 @@ Public Class clsEncrypt
 
         ' Setup file streams to handle input and output.
         fsInput = New FileStream(strInputFile, FileMode.Open, FileAccess.Read)
+        Try
 
-        msOutput = New MemoryStream
+            msOutput = New MemoryStream
 
-        ' Store the total number of bytes written
-        Dim bytBuffer() As Byte = New Byte(4096) {} 'blocksize is 4096 bytes.
-        Dim lngBytesProcessed As Long = 0
-        Dim lngFileLength As Long = fsInput.Length
-        Dim intBytesInCurrentBlock As Integer
+            ' Store the total number of bytes written
+            Dim bytBuffer() As Byte = New Byte(4096) {} 'blocksize is 4096 bytes.
+            Dim lngBytesProcessed As Long = 0
+            Dim lngFileLength As Long = fsInput.Length
+            Dim intBytesInCurrentBlock As Integer
 
-        ' Create variables to help with read and write.
-        Dim csCryptoStream As CryptoStream ' Define the Declare cryptostream variable to be used for encrypting/decrypting
+            ' Create variables to help with read and write.
+            Dim csCryptoStream As CryptoStream ' Define the Declare cryptostream variable to be used for encrypting/decrypting
 
-        ' When encrypting/decrypting a file, CryptoStream will be used to read from the Input file, perform the 
-        ' encryption/decryption and then finally write the result to the Output stream.
-        Dim rmCryptoProvider As New RijndaelManaged
+            ' When encrypting/decrypting a file, CryptoStream will be used to read from the Input file, perform the 
+            ' encryption/decryption and then finally write the result to the Output stream.
+            Dim rmCryptoProvider As New RijndaelManaged
 
-        ' I used this to prevent padding errors while decrypting on different computers.
-        rmCryptoProvider.Padding = PaddingMode.ANSIX923
-        Select Case Direction
-            Case CryptoAction.ActionEncrypt
-                csCryptoStream = New CryptoStream(msOutput,
-                      rmCryptoProvider.CreateEncryptor(bytKey, bytIV),
-                      CryptoStreamMode.Write)
+            ' I used this to prevent padding errors while decrypting on different computers.
+            rmCryptoProvider.Padding = PaddingMode.ANSIX923
+            Select Case Direction
+                Case CryptoAction.ActionEncrypt
+                    csCryptoStream = New CryptoStream(msOutput,
+                          rmCryptoProvider.CreateEncryptor(bytKey, bytIV),
+                          CryptoStreamMode.Write)
 
-            Case CryptoAction.ActionDecrypt
-                csCryptoStream = New CryptoStream(msOutput,
-                      rmCryptoProvider.CreateDecryptor(bytKey, bytIV),
-                      CryptoStreamMode.Write)
-
-
-        End Select
-
-        Do Until lngBytesProcessed >= lngFileLength
-            intBytesInCurrentBlock = fsInput.Read(bytBuffer, 0, 4096)
-            csCryptoStream.Write(bytBuffer, 0, intBytesInCurrentBlock)
-            lngBytesProcessed = lngBytesProcessed + intBytesInCurrentBlock
-        Loop
+                Case CryptoAction.ActionDecrypt
+                    csCryptoStream = New CryptoStream(msOutput,
+                          rmCryptoProvider.CreateDecryptor(bytKey, bytIV),
+                          CryptoStreamMode.Write)
 
 
-        csCryptoStream.Close()
-        fsInput.Close()
-        EncryptOrDecryptStream = msOutput
+            End Select
 
-        msOutput.Close()
+            Do Until lngBytesProcessed >= lngFileLength
+                intBytesInCurrentBlock = fsInput.Read(bytBuffer, 0, 4096)
+                csCryptoStream.Write(bytBuffer, 0, intBytesInCurrentBlock)
+                lngBytesProcessed = lngBytesProcessed + intBytesInCurrentBlock
+            Loop
+
+
+            csCryptoStream.Close()
+            fsInput.Close()
+            ' Closing the CryptoStream closed msOutput, so the caller gets a new stream over its bytes.
+            EncryptOrDecryptStream = New MemoryStream(msOutput.ToArray)
+
+            msOutput.Close()
+        Finally
+            ' Closed on failure too, so that the file stays unlocked.
+            fsInput.Close()
+        End Try
 
     End Function
     Public Sub EncryptOrDecryptByte(ByVal strInputFile() As Byte, ByVal strOutputFile As String,
@@ -216,6 +227,8 @@ Public Class clsEncrypt
             ' encryption/decryption and then finally write the file to the Output file.
             Dim rmCryptoProvider As New RijndaelManaged
 
+            ' The same padding as the file and stream functions, so that either can read what this writes.
+            rmCryptoProvider.Padding = PaddingMode.ANSIX923
             Select Case Direction
                 Case CryptoAction.ActionEncrypt
                     csCryptoStream = New CryptoStream(fsOutput,
@@ -242,7 +255,11 @@ Public Class clsEncrypt
             fsOutput.Close()
 
         Catch ex As Exception
-
+            ' A failure (a path that can't be written, or a wrong key's padding error) goes to the caller.
+            Throw
+        Finally
+            msInput?.Close()
+            fsOutput?.Close()
         End Try
     End Sub
 End Class

@@ -186,107 +186,109 @@ NextDoc:
             ' order. Column order must stay front, rear, date to match the ordinals read below.
             Dim commandString As String = "SELECT front_file,rear_file,date_processed FROM ARP_Item WHERE ARP_Item.id = @id ORDER BY doc_type"
             If frmMain.SQLLocation = "Demo" Then
-                Dim ceConn As New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
-                ceConn.Open()
-                Dim cmdSelect As New SqlCeCommand(commandString, ceConn)
-                ' The first grid column must hold the ARP_Item id.
-                cmdSelect.Parameters.AddWithValue("@id", row.Cells(0).Value)
-                Dim reader As SqlCeDataReader = cmdSelect.ExecuteReader()
+                Using ceConn As New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
+                    ceConn.Open()
+                    Dim cmdSelect As New SqlCeCommand(commandString, ceConn)
+                    ' The first grid column must hold the ARP_Item id.
+                    cmdSelect.Parameters.AddWithValue("@id", row.Cells(0).Value)
+                    Dim reader As SqlCeDataReader = cmdSelect.ExecuteReader()
 
-                While reader.Read()
-                    Dim imgStream As New MemoryStream((reader.GetSqlBinary(0)))
-                    Dim frontImage As System.Drawing.Image
-                    Try
-                        frontImage = System.Drawing.Image.FromStream(imgStream)
-                    Catch ex As Exception
-                        GoTo nextarp
-                    End Try
+                    While reader.Read()
+                        Dim imgStream As New MemoryStream((reader.GetSqlBinary(0)))
+                        Dim frontImage As System.Drawing.Image
+                        Try
+                            frontImage = System.Drawing.Image.FromStream(imgStream)
+                        Catch ex As Exception
+                            GoTo nextarp
+                        End Try
 
-                    If rbFront.Checked Then
-                        Select Case arpInt
-                            Case 1
-                                arpPage.DrawImage(frontImage, 1, 0.5, 6.5, 3)
-                                ' Search captions sit 3.25 inches below the image top, at x = 2.
-                                ' For slot 1, the image starts at 0.5 and the caption at 3.75.
-                                arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 3.75, 2, 0.15)
-                            Case 2
-                                arpPage.DrawImage(frontImage, 1, 4, 6.5, 3)
-                                arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 7.25, 2, 0.15)
-                            Case 3
-                                arpPage.DrawImage(frontImage, 1, 7.5, 6.5, 3)
-                                arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 10.75, 2, 0.15)
-                        End Select
-                        arpInt += 1
-                        If arpInt > 3 Then
+                        If rbFront.Checked Then
+                            Select Case arpInt
+                                Case 1
+                                    arpPage.DrawImage(frontImage, 1, 0.5, 6.5, 3)
+                                    ' Search captions sit 3.25 inches below the image top, at x = 2.
+                                    ' For slot 1, the image starts at 0.5 and the caption at 3.75.
+                                    arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 3.75, 2, 0.15)
+                                Case 2
+                                    arpPage.DrawImage(frontImage, 1, 4, 6.5, 3)
+                                    arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 7.25, 2, 0.15)
+                                Case 3
+                                    arpPage.DrawImage(frontImage, 1, 7.5, 6.5, 3)
+                                    arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 10.75, 2, 0.15)
+                            End Select
+                            arpInt += 1
+                            If arpInt > 3 Then
+                                arpReport.Document.Pages.Add(arpPage)
+                                arpPage = New GrapeCity.ActiveReports.Document.Section.Page
+                                arpInt = 1
+                            End If
+                        Else
+                            arpPage.DrawImage(frontImage, 1, 1, 6.5, 3)
+                            arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 4.25, 2, 0.15)
+
+                            imgStream = New MemoryStream((reader.GetSqlBinary(1)))
+                            Dim rearImage As System.Drawing.Image = System.Drawing.Image.FromStream(imgStream)
+                            arpPage.DrawImage(rearImage, 1, 5, 6.5, 3)
+                            arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 8.25, 2, 0.15)
                             arpReport.Document.Pages.Add(arpPage)
                             arpPage = New GrapeCity.ActiveReports.Document.Section.Page
-                            arpInt = 1
                         End If
-                    Else
-                        arpPage.DrawImage(frontImage, 1, 1, 6.5, 3)
-                        arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 4.25, 2, 0.15)
-
-                        imgStream = New MemoryStream((reader.GetSqlBinary(1)))
-                        Dim rearImage As System.Drawing.Image = System.Drawing.Image.FromStream(imgStream)
-                        arpPage.DrawImage(rearImage, 1, 5, 6.5, 3)
-                        arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 8.25, 2, 0.15)
-                        arpReport.Document.Pages.Add(arpPage)
-                        arpPage = New GrapeCity.ActiveReports.Document.Section.Page
-                    End If
-nextarp:
-                End While
-                reader.Close()
-                ceConn.Close()
+    nextarp:
+                    End While
+                    reader.Close()
+                    ceConn.Close()
+                End Using
             Else
-                Dim sqlConn As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
-                sqlConn.Open()
+                Using sqlConn As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
+                    sqlConn.Open()
 
-                Dim cmdSelect As New SqlClient.SqlCommand(commandString, sqlConn)
-                cmdSelect.Parameters.AddWithValue("@id", row.Cells(0).Value)
-                Dim reader As SqlClient.SqlDataReader = cmdSelect.ExecuteReader()
+                    Dim cmdSelect As New SqlClient.SqlCommand(commandString, sqlConn)
+                    cmdSelect.Parameters.AddWithValue("@id", row.Cells(0).Value)
+                    Dim reader As SqlClient.SqlDataReader = cmdSelect.ExecuteReader()
 
-                While reader.Read()
-                    Dim imgStream As New MemoryStream((reader.GetSqlBinary(0)))
-                    Dim frontImage As System.Drawing.Image
-                    Try
-                        frontImage = System.Drawing.Image.FromStream(imgStream)
-                    Catch ex As Exception
-                        GoTo nextarp1
-                    End Try
+                    While reader.Read()
+                        Dim imgStream As New MemoryStream((reader.GetSqlBinary(0)))
+                        Dim frontImage As System.Drawing.Image
+                        Try
+                            frontImage = System.Drawing.Image.FromStream(imgStream)
+                        Catch ex As Exception
+                            GoTo nextarp1
+                        End Try
 
-                    If rbFront.Checked Then
-                        Select Case arpInt
-                            Case 1
-                                arpPage.DrawImage(frontImage, 1, 0.5, 6.5, 3)
-                                arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 3.75, 2, 0.15)
-                            Case 2
-                                arpPage.DrawImage(frontImage, 1, 4, 6.5, 3)
-                                arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 7.25, 2, 0.15)
-                            Case 3
-                                arpPage.DrawImage(frontImage, 1, 7.5, 6.5, 3)
-                                arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 10.75, 2, 0.15)
-                        End Select
-                        arpInt += 1
-                        If arpInt > 3 Then
+                        If rbFront.Checked Then
+                            Select Case arpInt
+                                Case 1
+                                    arpPage.DrawImage(frontImage, 1, 0.5, 6.5, 3)
+                                    arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 3.75, 2, 0.15)
+                                Case 2
+                                    arpPage.DrawImage(frontImage, 1, 4, 6.5, 3)
+                                    arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 7.25, 2, 0.15)
+                                Case 3
+                                    arpPage.DrawImage(frontImage, 1, 7.5, 6.5, 3)
+                                    arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 10.75, 2, 0.15)
+                            End Select
+                            arpInt += 1
+                            If arpInt > 3 Then
+                                arpReport.Document.Pages.Add(arpPage)
+                                arpPage = New GrapeCity.ActiveReports.Document.Section.Page
+                                arpInt = 1
+                            End If
+                        Else
+                            arpPage.DrawImage(frontImage, 1, 1, 6.5, 3)
+                            arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 4.25, 2, 0.15)
+
+                            imgStream = New MemoryStream((reader.GetSqlBinary(1)))
+                            Dim rearImage As System.Drawing.Image = System.Drawing.Image.FromStream(imgStream)
+                            arpPage.DrawImage(rearImage, 1, 5, 6.5, 3)
+                            arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 8.25, 2, 0.15)
                             arpReport.Document.Pages.Add(arpPage)
                             arpPage = New GrapeCity.ActiveReports.Document.Section.Page
-                            arpInt = 1
                         End If
-                    Else
-                        arpPage.DrawImage(frontImage, 1, 1, 6.5, 3)
-                        arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 4.25, 2, 0.15)
-
-                        imgStream = New MemoryStream((reader.GetSqlBinary(1)))
-                        Dim rearImage As System.Drawing.Image = System.Drawing.Image.FromStream(imgStream)
-                        arpPage.DrawImage(rearImage, 1, 5, 6.5, 3)
-                        arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 8.25, 2, 0.15)
-                        arpReport.Document.Pages.Add(arpPage)
-                        arpPage = New GrapeCity.ActiveReports.Document.Section.Page
-                    End If
-nextarp1:
-                End While
-                reader.Close()
-                sqlConn.Close()
+    nextarp1:
+                    End While
+                    reader.Close()
+                    sqlConn.Close()
+                End Using
             End If
 
             frmMain.ssProgress.Value += 1
@@ -329,24 +331,29 @@ nextarp1:
         ' The print routines call DoEvents, so the button is disabled to stop a second click from
         ' starting another print mid-run.
         Me.btnCreateTIF.Enabled = False
-        If rbCD.Checked Then
-            GetImagesFromCD("")
-        ElseIf rbSearch.Checked Then
-            GetARPImagesFromSearch()
-        ElseIf rbFile.Checked Then
-            Dim tempFile As String = ""
-            frmMain.ssInfo.Text = "Extracting Zip File..."
-            Dim result As Boolean = frmMain.ExtractZipFile(tempFile)
-            If result Then
-                ' The trailing separator is required because GetImagesFromCD appends file names
-                ' directly.
-                GetImagesFromCD(My.Utils.GetDataDirectory & "\Extract\")
+        Try
+            If rbCD.Checked Then
+                GetImagesFromCD("")
+            ElseIf rbSearch.Checked Then
+                GetARPImagesFromSearch()
+            ElseIf rbFile.Checked Then
+                Dim tempFile As String = ""
+                frmMain.ssInfo.Text = "Extracting Zip File..."
+                Dim result As Boolean = frmMain.ExtractZipFile(tempFile)
+                If result Then
+                    ' The trailing separator is required because GetImagesFromCD appends file names
+                    ' directly.
+                    GetImagesFromCD(My.Utils.GetDataDirectory & "\Extract\")
+                End If
+
+                frmMain.ssInfo.Text = ""
+
             End If
-
-            frmMain.ssInfo.Text = ""
-
-        End If
-        Me.btnCreateTIF.Enabled = True
+        Finally
+            ' Also after a failure, so that the dialog can print again.
+            Me.btnCreateTIF.Enabled = True
+            frmMain.ssProgress.Visible = False
+        End Try
     End Sub
 
     Private Function GetDDAFromDB() As Boolean
@@ -441,10 +448,10 @@ nextarp1:
             If Not initialCheck Then
                 ' A record runs from just past the previous row's offset to four bytes before this
                 ' row's offset. With offsets 100 and 600, checkLength is 496 and reading starts at
-                ' position 103. VB array bounds are inclusive, so arpCheckF holds checkLength + 1
-                ' bytes.
+                ' position 103. VB array bounds are inclusive, so the upper bound checkLength - 1
+                ' gives arpCheckF exactly the checkLength bytes read.
                 checkLength = reader("offset") - lastOffset - 4
-                Dim arpCheckF(checkLength) As Byte
+                Dim arpCheckF(checkLength - 1) As Byte
                 Dim fileSubF As FileStream
                 Dim fileSubB As FileStream
 
@@ -478,6 +485,7 @@ nextarp1:
             lastOffset = reader("offset")
             initialCheck = False
         Loop
+        binfs.Close()
         reader.Close()
         myDBConn.Close()
     End Sub

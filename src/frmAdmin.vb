@@ -60,23 +60,30 @@ Public Class frmAdmin
                     MessageBox.Show("The remote database connection properties have not been set up.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
-                Dim SQLSecurityCon As New SqlConnection(frmMain.SQLConnectionString)
-                SQLSecurityCon.Open()
-                Dim SQLuser_name As String = "SELECT UPPER(user_name) FROM Users " & _
-                    "WHERE user_name = @user_name"
-                Dim SQLSecurityCMD As New SqlCommand(SQLuser_name, SQLSecurityCon)
-                SQLSecurityCMD.Parameters.AddWithValue("@user_name", dgvUsers.Rows(e.RowIndex).Cells(1).Value.ToString.ToUpper)
-                Dim SQLSecurityDR As SqlDataReader
-                SQLSecurityDR = SQLSecurityCMD.ExecuteReader
-                If SQLSecurityDR.HasRows = True Then
-                    MessageBox.Show("This user is already in use remotely.", "User In Use", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                ' A server that can't be reached leaves the user Local, as the move below does.
+                Try
+                    Dim SQLSecurityCon As New SqlConnection(frmMain.SQLConnectionString)
+                    SQLSecurityCon.Open()
+                    Dim SQLuser_name As String = "SELECT UPPER(user_name) FROM Users " & _
+                        "WHERE user_name = @user_name"
+                    Dim SQLSecurityCMD As New SqlCommand(SQLuser_name, SQLSecurityCon)
+                    SQLSecurityCMD.Parameters.AddWithValue("@user_name", dgvUsers.Rows(e.RowIndex).Cells(1).Value.ToString.ToUpper)
+                    Dim SQLSecurityDR As SqlDataReader
+                    SQLSecurityDR = SQLSecurityCMD.ExecuteReader
+                    If SQLSecurityDR.HasRows = True Then
+                        MessageBox.Show("This user is already in use remotely.", "User In Use", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        SQLSecurityDR.Close()
+                        SQLSecurityCon.Close()
+                        dgvUsers.Rows(e.RowIndex).Cells(3).Value = "Local"
+                        Exit Sub
+                    End If
                     SQLSecurityDR.Close()
                     SQLSecurityCon.Close()
+                Catch ex As Exception
                     dgvUsers.Rows(e.RowIndex).Cells(3).Value = "Local"
+                    MessageBox.Show("Could not connect to remote database.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
-                End If
-                SQLSecurityDR.Close()
-                SQLSecurityCon.Close()
+                End Try
             ElseIf DataBase = "Remote" And dgvUsers.Rows(e.RowIndex).Cells(3).Value = "Local" Then
                 Dim SecurityConStr As String = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
                 Dim SecurityCon As New SqlCeConnection(SecurityConStr)
@@ -99,7 +106,8 @@ Public Class frmAdmin
             End If
         End If
         If dgvUsers.Rows(e.RowIndex).Cells(3).Value = "Local" Then
-            Dim SecurityConStr As String = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            ' In demo mode the users listed are Demo.sdf's, so the change goes there.
+            Dim SecurityConStr As String = "DataSource=" & My.Utils.GetDataDirectory & If(DataBase = "Demo", "\Demo.sdf", "\ARP.sdf") & ";pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
             Dim SecurityCon As New SqlCeConnection(SecurityConStr)
             SecurityCon.Open()
             Dim SecurityCMD As New SqlCeCommand("SELECT COUNT(user_name) FROM Users WHERE user_name = @user_name", SecurityCon)
@@ -119,8 +127,12 @@ Public Class frmAdmin
                 SecurityCMD.ExecuteNonQuery()
             End If
             SecurityCon.Close()
-            If frmMain.SQLConnectionString <> "" Then
-                DeleteRemoteUser(dgvUsers.Rows(e.RowIndex).Cells(1).Value)
+            If frmMain.SQLConnectionString <> "" And DataBase <> "Demo" Then
+                Try
+                    DeleteRemoteUser(dgvUsers.Rows(e.RowIndex).Cells(1).Value)
+                Catch ex As Exception
+                    MessageBox.Show("Could not connect to remote database.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
             End If
             If frmMain.UserName = dgvUsers.Rows(e.RowIndex).Cells(1).Value And frmMain.UserPass = dgvUsers.Rows(e.RowIndex).Cells(4).Value Then
                 frmMain.SQLLocation = "Local"
@@ -157,7 +169,8 @@ Public Class frmAdmin
                 End If
                 MessageBox.Show("User information updated!", "User Update", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
-                dgvUsers.Rows(e.RowIndex).Cells(3).Value = "Local"
+                ' Back to where the user was when the edit began: Local for a move, Remote for a remote user's type.
+                dgvUsers.Rows(e.RowIndex).Cells(3).Value = DataBase
                 MessageBox.Show("Could not connect to remote database.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
@@ -248,10 +261,12 @@ Public Class frmAdmin
             Exit Sub
         End If
         Dim HasNumber As Boolean = False
+        Dim HasLetter As Boolean = False
         For i As Integer = 0 To txtPass1.Text.Length - 1
             If Char.IsDigit(txtPass1.Text, i) = True Then HasNumber = True
+            If Char.IsLetter(txtPass1.Text, i) = True Then HasLetter = True
         Next
-        If HasNumber = False Then
+        If HasNumber = False Or HasLetter = False Then
             MessageBox.Show("The password must contain at least one letter and one number.", "Incorrect Password", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ClearTextBox()
             Exit Sub
@@ -276,20 +291,22 @@ Public Class frmAdmin
         ' check SQL Remote users
         If frmMain.SQLConnectionString <> "" Then
             Try
-                Dim SQLSecurityCon As New SqlConnection(frmMain.SQLConnectionString)
-                SQLSecurityCon.Open()
-                Dim SQLSecurityCMD As New SqlCommand("SELECT UPPER(user_name) FROM Users WHERE user_name = @user_name", SQLSecurityCon)
-                SQLSecurityCMD.Parameters.AddWithValue("@user_name", txtUserName.Text.ToUpper)
-                Dim SQLSecurityDR As SqlDataReader
-                SQLSecurityDR = SQLSecurityCMD.ExecuteReader
-                While SQLSecurityDR.Read
-                    MessageBox.Show("This user is already in use.  Please choose a different one.", "User In Use", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Using SQLSecurityCon As New SqlConnection(frmMain.SQLConnectionString)
+                    SQLSecurityCon.Open()
+                    Dim SQLSecurityCMD As New SqlCommand("SELECT UPPER(user_name) FROM Users WHERE user_name = @user_name", SQLSecurityCon)
+                    SQLSecurityCMD.Parameters.AddWithValue("@user_name", txtUserName.Text.ToUpper)
+                    Dim SQLSecurityDR As SqlDataReader
+                    SQLSecurityDR = SQLSecurityCMD.ExecuteReader
+                    While SQLSecurityDR.Read
+                        MessageBox.Show("This user is already in use.  Please choose a different one.", "User In Use", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        SQLSecurityDR.Close()
+                        SQLSecurityCon.Close()
+                        SecurityCon.Close()
+                        Exit Sub
+                    End While
                     SQLSecurityDR.Close()
                     SQLSecurityCon.Close()
-                    Exit Sub
-                End While
-                SQLSecurityDR.Close()
-                SQLSecurityCon.Close()
+                End Using
             Catch ex As Exception
                 MessageBox.Show("Could not connect to remote database.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
@@ -478,6 +495,7 @@ Public Class frmAdmin
             My.Application.DoEvents()
         End While
         dreader.Close()
+        If scon IsNot Nothing Then scon.Close() Else SQLcon.Close()
         sql = "DELETE FROM Item WHERE cd_no BETWEEN " & txtCDFrom.Value & " AND " & txtCDTo.Value
         If rbLockboxLocal.Checked = True And frmMain.SQLLocation <> "Demo" Then
             marker = "DataSource=" & My.Utils.GetDataDirectory & "\Lockbox.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
@@ -540,6 +558,7 @@ Public Class frmAdmin
             My.Application.DoEvents()
         End While
         dreader.Close()
+        If scon IsNot Nothing Then scon.Close() Else SQLcon.Close()
         sql = "DELETE FROM ARP_Item WHERE cd_no BETWEEN " & txtCDFrom.Value & " AND " & txtCDTo.Value
         If rbARPLocal.Checked = True And frmMain.SQLLocation <> "Demo" Then
             marker = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"

@@ -77,11 +77,11 @@ Public Class frmCreateDB
         'Check Connection
         Try
             If rbSQLAuthentication.Checked = True Then
-                mySqlConnection = New SqlConnection("server=" & cboServer.Text & ";database=master;uid=" & txtUserName.Text & ";pwd=" & txtPassword.Text)
+                mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, "master", txtUserName.Text, txtPassword.Text))
 
             Else
 
-                mySqlConnection = New SqlConnection("server=" & cboServer.Text & ";database=master;integrated security=SSPI;persist security info=False;Trusted_Connection=yes")
+                mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, "master", Nothing, Nothing))
             End If
             mySqlConnection.Open()
         Catch ex As Exception
@@ -99,6 +99,7 @@ Public Class frmCreateDB
             cmdCreate.ExecuteNonQuery()
             mySqlConnection.Close()
         Catch ex As Exception
+            mySqlConnection.Close()
             MessageBox.Show("There was a problem creating database " & txtDBName.Text & " on the SQL Server.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
             btnCreate.Enabled = True
             Exit Sub
@@ -108,28 +109,34 @@ Public Class frmCreateDB
         If rbSQLAuthentication.Checked = True Then
             ' Reconnect with the new database as the default, so the script's tables are built
             ' there and not in master.
-            mySqlConnection = New SqlConnection("server=" & cboServer.Text & ";database=" & txtDBName.Text & ";uid=" & txtUserName.Text & ";pwd=" & txtPassword.Text)
+            mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, txtDBName.Text, txtUserName.Text, txtPassword.Text))
 
         Else
 
-            mySqlConnection = New SqlConnection("server=" & cboServer.Text & ";database=" & txtDBName.Text & ";integrated security=SSPI;persist security info=False;Trusted_Connection=yes")
+            mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, txtDBName.Text, Nothing, Nothing))
         End If
-        mySqlConnection.Open()
+        ' The script ships beside the program, in the data directory. A statement that fails, or a
+        ' script that can't be read, is reported like the steps above.
+        Try
+            mySqlConnection.Open()
 
+            Dim SqlCommand As String() = File.ReadAllText(My.Utils.GetDataDirectory() & "\Create Database.sql").Split(New Char() {"#"c})
+            ' The script is split on '#', and the piece after the last '#' is never run. For example,
+            ' "A#B#" gives "A", "B", "" and only A and B execute, so every statement must end with
+            ' '#'.
+            For iCont As Integer = 0 To SqlCommand.Length - 2
+                Dim ccc As New SqlCommand(SqlCommand(iCont).Trim, mySqlConnection)
+                ccc.ExecuteNonQuery()
 
-        ' This is a relative path, resolved against the current working directory.
-        Dim SqlCommand As String() = File.ReadAllText("Create Database.sql").Split(New Char() {"#"c})
-        ' The script is split on '#', and the piece after the last '#' is never run. For example,
-        ' "A#B#" gives "A", "B", "" and only A and B execute, so every statement must end with
-        ' '#'.
-        For iCont As Integer = 0 To SqlCommand.Length - 2
-            Dim ccc As New SqlCommand(SqlCommand(iCont).Trim, mySqlConnection)
-            ccc.ExecuteNonQuery()
-
-            My.Application.DoEvents()
-        Next
-        mySqlConnection.Close()
-        btnCreate.Enabled = True
+                My.Application.DoEvents()
+            Next
+        Catch ex As Exception
+            MessageBox.Show("There was a problem creating the tables of database " & txtDBName.Text & " on the SQL Server.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        Finally
+            mySqlConnection.Close()
+            btnCreate.Enabled = True
+        End Try
 
         MessageBox.Show("The database " & txtDBName.Text & " has been created.", "Database Created", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Me.Close()

@@ -104,15 +104,10 @@ Public Class frmDB
             ' These connection strings must match the ones OK_Click saves, or a tested connection
             ' could differ from the stored one.
             If Me.rbSQLAuthentication.Checked = True Then 'A User Name and Password are required for SQL Authentication connections
-                dbconnection = New SqlConnection("server=" & cboServer.Text & _
-                                                 ";database=" & cboDatabase.Text & _
-                                                 ";uid=" & txtUserName.Text & _
-                                                 ";pwd=" & txtPassword.Text)
+                dbconnection = New SqlConnection(ConnectionString(cboServer.Text, cboDatabase.Text, txtUserName.Text, txtPassword.Text))
                 dbconnection.Open()
             Else
-                dbconnection = New SqlConnection("server=" & cboServer.Text & _
-                                                 ";database=" & cboDatabase.Text & _
-                                                ";integrated security=SSPI;persist security info=False;Trusted_Connection=yes")
+                dbconnection = New SqlConnection(ConnectionString(cboServer.Text, cboDatabase.Text, Nothing, Nothing))
                 dbconnection.Open()
             End If
 
@@ -131,6 +126,9 @@ Public Class frmDB
                 Else
                     Return False
                 End If
+            Finally
+                ' Closing the connection closes its reader too.
+                dbconnection.Close()
             End Try
 
         Catch ex As Exception
@@ -141,6 +139,23 @@ Public Class frmDB
             Return False
         End Try
 
+    End Function
+
+    ''' <summary>
+    ''' The connection string for a server and database: SQL authentication with UserName and
+    ''' Password, or Windows authentication when UserName is Nothing. The builder quotes a value
+    ''' that holds a semicolon or an equals sign.
+    ''' </summary>
+    Friend Shared Function ConnectionString(ByVal Server As String, ByVal Database As String, ByVal UserName As String, ByVal Password As String) As String
+        Dim builder As New SqlConnectionStringBuilder With {.DataSource = Server, .InitialCatalog = Database}
+        If UserName Is Nothing Then
+            builder.IntegratedSecurity = True
+            builder.PersistSecurityInfo = False
+        Else
+            builder.UserID = UserName
+            builder.Password = Password
+        End If
+        Return builder.ConnectionString
     End Function
 
     Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
@@ -168,14 +183,9 @@ Public Class frmDB
         'test the connection, and if it's good, save everything 
         If TestConnection(False) = True Then
         If rbSQLAuthentication.Checked = True Then 'A User Name and Password are required for SQL Authentication connections
-            frmMain.SQLConnectionString = "server=" & cboServer.Text & _
-                                             ";database=" & cboDatabase.Text & _
-                                             ";uid=" & txtUserName.Text & _
-                                             ";pwd=" & txtPassword.Text
+            frmMain.SQLConnectionString = ConnectionString(cboServer.Text, cboDatabase.Text, txtUserName.Text, txtPassword.Text)
         Else
-            frmMain.SQLConnectionString = "server=" & cboServer.Text & _
-                                             ";database=" & cboDatabase.Text & _
-                                             ";integrated security=SSPI;persist security info=False;Trusted_Connection=yes"
+            frmMain.SQLConnectionString = ConnectionString(cboServer.Text, cboDatabase.Text, Nothing, Nothing)
         End If
 
         ' Create the document, and add the root element 
@@ -185,12 +195,12 @@ Public Class frmDB
 
         'here is the server
         Dim Node As XmlElement = doc.CreateElement("Server")
-        Node.InnerXml = cboServer.Text
+        Node.InnerText = cboServer.Text
         rootNode.AppendChild(Node)
 
         'here is the database
         Node = doc.CreateElement("Database")
-        Node.InnerXml = cboDatabase.Text
+        Node.InnerText = cboDatabase.Text
         rootNode.AppendChild(Node)
 
         'here are the authentication properties
@@ -204,11 +214,11 @@ Public Class frmDB
 
             'here is the UID and PWD
             ChildNode = doc.CreateElement("UID")
-            ChildNode.InnerXml = txtUserName.Text
+            ChildNode.InnerText = txtUserName.Text
             Node.AppendChild(ChildNode)
 
             ChildNode = doc.CreateElement("Password")
-            ChildNode.InnerXml = txtPassword.Text
+            ChildNode.InnerText = txtPassword.Text
             Node.AppendChild(ChildNode)
 
         Else
@@ -297,8 +307,8 @@ Public Class frmDB
                 ' OK_Click writes them. A Windows entry has only Type.
                 If xmlServer.ChildNodes(0).InnerXml = "SQL" Then
                     Me.rbSQLAuthentication.Checked = True
-                    Me.txtUserName.Text = xmlServer.ChildNodes(1).InnerXml
-                    Me.txtPassword.Text = xmlServer.ChildNodes(2).InnerXml
+                    Me.txtUserName.Text = xmlServer.ChildNodes(1).InnerText
+                    Me.txtPassword.Text = xmlServer.ChildNodes(2).InnerText
                 Else
                     Me.rbWindowsAuthentication.Checked = True
                 End If
@@ -306,10 +316,12 @@ Public Class frmDB
             xmlServers = doc.SelectNodes("/Root")
             For Each xmlServer In xmlServers
                 'set the server 
-                Me.cboServer.SelectedIndex = Me.cboServer.Items.IndexOf(xmlServer.ChildNodes(0).InnerXml)
+                Me.cboServer.SelectedIndex = Me.cboServer.Items.IndexOf(xmlServer.ChildNodes(0).InnerText)
+                ' A saved server that the search did not list is typed in as the user would.
+                If Me.cboServer.SelectedIndex < 0 Then Me.cboServer.Text = xmlServer.ChildNodes(0).InnerText
                 LoadDatabaseList()
                 'set the db
-                Me.cboDatabase.SelectedIndex = Me.cboDatabase.Items.IndexOf(xmlServer.ChildNodes(1).InnerXml)
+                Me.cboDatabase.SelectedIndex = Me.cboDatabase.Items.IndexOf(xmlServer.ChildNodes(1).InnerText)
             Next
             'close references
             doc = Nothing : xmlServers = Nothing : xmlServer = Nothing

@@ -76,27 +76,28 @@ Public Class frmLogin
         If frmMain.SQLConnectionString = "" Then
             Return blnRemotePass
         End If
-        Dim SQL_Conn As New SqlConnection(frmMain.SQLConnectionString)
-        SQL_Conn.Open()
-        Dim strSQL As String = "SELECT * FROM Users WHERE user_name = @user_name AND password = @password"
-        Dim SQL_Comm As New SqlCommand(strSQL, SQL_Conn)
-        SQL_Comm.Parameters.AddWithValue("@user_name", txtUsername.Text)
-        SQL_Comm.Parameters.AddWithValue("@password", txtPassword.Text)
-        Dim SQL_Reader As SqlDataReader = SQL_Comm.ExecuteReader()
-        Dim secureData As New UserAccess
+        Using SQL_Conn As New SqlConnection(frmMain.SQLConnectionString)
+            SQL_Conn.Open()
+            Dim strSQL As String = "SELECT * FROM Users WHERE user_name = @user_name AND password = @password"
+            Dim SQL_Comm As New SqlCommand(strSQL, SQL_Conn)
+            SQL_Comm.Parameters.AddWithValue("@user_name", txtUsername.Text)
+            SQL_Comm.Parameters.AddWithValue("@password", txtPassword.Text)
+            Dim SQL_Reader As SqlDataReader = SQL_Comm.ExecuteReader()
+            Dim secureData As New UserAccess
 
-        While SQL_Reader.Read()
-            frmMain.UserName = SQL_Reader.GetString(1)
-            frmMain.UserType = SQL_Reader.GetString(3)
-            frmMain.SQLLocation = "Remote"
-            frmAdmin.DataBase = "Remote"
-            frmMain.LockboxAccountsSQL = secureData.LockboxAccounts(SQL_Reader.GetString(1))
-            frmMain.ARPAccountsSQL = secureData.ARPAccounts(SQL_Reader.GetString(1))
-            frmMain.UserPass = SQL_Reader.GetString(2)
-            blnRemotePass = True
-        End While
-        SQL_Reader.Close()
-        SQL_Conn.Close()
+            While SQL_Reader.Read()
+                frmMain.UserName = SQL_Reader.GetString(1)
+                frmMain.UserType = SQL_Reader.GetString(3)
+                frmMain.SQLLocation = "Remote"
+                frmAdmin.DataBase = "Remote"
+                frmMain.LockboxAccountsSQL = secureData.LockboxAccounts(SQL_Reader.GetString(1))
+                frmMain.ARPAccountsSQL = secureData.ARPAccounts(SQL_Reader.GetString(1))
+                frmMain.UserPass = SQL_Reader.GetString(2)
+                blnRemotePass = True
+            End While
+            SQL_Reader.Close()
+            SQL_Conn.Close()
+        End Using
         Return blnRemotePass
     End Function
 

@@ -43,18 +43,18 @@ Partial Public Class frmMain
         ' and a high amount on its own is ignored. The check number fields follow the same rule.
         If IsNumeric(txtARPLowAmount.Text) And IsNumeric(txtARPHighAmount.Text) Then
             SearchString.Append("(doc_id IN (SELECT doc_id FROM ARP_Data WHERE ")
-            SearchString.Append("(field_name = 'Check Amount') AND " & "(number_value BETWEEN " & txtARPLowAmount.Text & " AND " & txtARPHighAmount.Text & "))) AND ")
+            SearchString.Append("(field_name = 'Check Amount') AND " & "(number_value BETWEEN " & SqlNumber(txtARPLowAmount.Text) & " AND " & SqlNumber(txtARPHighAmount.Text) & "))) AND ")
         ElseIf IsNumeric(txtARPLowAmount.Text) Then
             SearchString.Append("(doc_id IN (SELECT doc_id FROM ARP_Data WHERE ")
-            SearchString.Append("(field_name = 'Check Amount') AND " & "(number_value = " & txtARPLowAmount.Text & "))) AND ")
+            SearchString.Append("(field_name = 'Check Amount') AND " & "(number_value = " & SqlNumber(txtARPLowAmount.Text) & "))) AND ")
         End If
 
         If IsNumeric(txtARPLowCheck.Text) And IsNumeric(txtARPHighCheck.Text) Then
             SearchString.Append("(doc_id IN (SELECT doc_id FROM ARP_Data WHERE ")
-            SearchString.Append("(field_name = 'Check Number') AND " & "(number_value BETWEEN " & txtARPLowCheck.Text & " AND " & txtARPHighCheck.Text & "))) AND ")
+            SearchString.Append("(field_name = 'Check Number') AND " & "(number_value BETWEEN " & SqlNumber(txtARPLowCheck.Text) & " AND " & SqlNumber(txtARPHighCheck.Text) & "))) AND ")
         ElseIf IsNumeric(txtARPLowCheck.Text) Then
             SearchString.Append("(doc_id IN (SELECT doc_id FROM ARP_Data WHERE ")
-            SearchString.Append("(field_name = 'Check Number') AND " & "(number_value = " & txtARPLowCheck.Text & "))) AND ")
+            SearchString.Append("(field_name = 'Check Number') AND " & "(number_value = " & SqlNumber(txtARPLowCheck.Text) & "))) AND ")
         End If
 
         If chkARPDateSearch.Checked Then
@@ -95,12 +95,12 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Non-numeric input becomes NULL. A comparison with NULL is never true in SQL, so that
-    ''' condition matches no rows.
+    ''' condition matches no rows. Numeric input is written as the String overload writes it.
     ''' </summary>
     Private Function SqlNumber(ByVal Value As Object) As String
         Dim NumberText As String = Convert.ToString(Value)
         If IsNumeric(NumberText) Then
-            Return NumberText
+            Return SqlNumber(NumberText)
         End If
         Return "NULL"
     End Function
@@ -273,9 +273,9 @@ Partial Public Class frmMain
             ds = CD.SQL_CE_Data_Reader(sql, Con)
         Else
             Con = SQLConnectionString
-            ' Replaces every occurrence of "REAL" in the query text before it is sent to the
-            ' server.
-            sql = sql.Replace("REAL", "MONEY")
+            ' Turns a REAL conversion in the query text into MONEY before it is sent to the
+            ' server; the values searched for are left as typed.
+            sql = sql.Replace("CONVERT(REAL,", "CONVERT(MONEY,")
             ds = CD.SQL_Data_Reader(sql, Con)
         End If
 
@@ -307,6 +307,7 @@ Partial Public Class frmMain
             If ItemCount = 0 Then
                 ssInfo.Text = "Your search found 0 items."
                 My.Application.DoEvents()
+                LoadingGrid = False
             Else
                 tabARP.SelectedIndex = 2
                 ssProgress.Value = 0
@@ -340,7 +341,7 @@ Partial Public Class frmMain
                     Dim ItemDR As DataTableReader
 
                     If SQLLocation = "Local" Or SQLLocation = "Demo" Then
-                        Dim DA As New SqlCeDataAdapter(ItemSQL, Con)
+                        Dim DA As New SqlCeDataAdapter(ItemSQL, CeCon)
                         DA.Fill(ItemDS)
                     Else
                         Con = SQLConnectionString
@@ -388,6 +389,7 @@ Partial Public Class frmMain
                     My.Application.DoEvents()
                 End While
                 DR.Close()
+                If CeCon IsNot Nothing Then CeCon.Close()
 
                 InteruptLoading = False
                 ssProgress.Visible = False

@@ -76,6 +76,7 @@ Partial Public Class frmMain
                     reader = New StreamReader(ms)
                     doc.LoadXml(reader.ReadToEnd)
                     CD = CInt(doc.GetElementsByTagName("CD").Item(0).InnerXml)
+                    CurrentCD = CD
                     reader.Close()
                     ms.Close()
                 Loop
@@ -132,6 +133,9 @@ Partial Public Class frmMain
             If CheckCol.Count > 1 Then
                 btnARPNextImage.Enabled = True
                 btnARPPrevImage.Enabled = True
+            Else
+                btnARPNextImage.Enabled = False
+                btnARPPrevImage.Enabled = False
             End If
             btnARPZoom.Enabled = True
             btnARPFlip.Enabled = True
@@ -239,14 +243,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnARPNextTran_Click(sender As Object, e As EventArgs) Handles btnARPNextTran.Click
-        If dgvARPItems.CurrentRow.Index < dgvARPItems.Rows.Count - 1 Then
+        If dgvARPItems.CurrentRow IsNot Nothing AndAlso dgvARPItems.CurrentRow.Index < dgvARPItems.Rows.Count - 1 Then
             dgvARPItems.CurrentCell = dgvARPItems.Rows(dgvARPItems.CurrentRow.Index + 1).Cells(3)
             ARPDisplaySelectedItem(dgvARPItems.CurrentRow.Index)
         End If
     End Sub
 
     Private Sub btnARPPrevTran_Click(sender As Object, e As EventArgs) Handles btnARPPrevTran.Click
-        If dgvARPItems.CurrentRow.Index > 0 Then
+        If dgvARPItems.CurrentRow IsNot Nothing AndAlso dgvARPItems.CurrentRow.Index > 0 Then
             dgvARPItems.CurrentCell = dgvARPItems.Rows(dgvARPItems.CurrentRow.Index - 1).Cells(3)
             ARPDisplaySelectedItem(dgvARPItems.CurrentRow.Index)
         End If
@@ -255,11 +259,10 @@ Partial Public Class frmMain
     Private Sub btnRegisterARPFile_Click(sender As Object, e As EventArgs) Handles btnRegisterARPFile.Click
         ssInfo.Text = "Extracting Zip File..."
         Try
-            ExtractZipFile("")
-            LoadARPFile(My.Utils.GetDataDirectory() & "\Extract\")
+            If ExtractZipFile("") Then LoadARPFile(My.Utils.GetDataDirectory() & "\Extract\")
         Catch ex As Exception
-            Dim filename As String = String.Format("C:\ArpExceptionLog_{0:dd-MMM-yyyy}.txt", DateTime.Today)
-            File.AppendAllText(filename, $"{DateTime.Today:dd-MMM-yyyy HH:mm:ss}: {ex.Message.ToString}{Environment.NewLine}")
+            Dim filename As String = String.Format(My.Utils.GetDataDirectory() & "\ArpExceptionLog_{0:dd-MMM-yyyy}.txt", DateTime.Today)
+            File.AppendAllText(filename, $"{DateTime.Now:dd-MMM-yyyy HH:mm:ss}: {ex.Message.ToString}{Environment.NewLine}")
             MessageBox.Show("An exception occurred: " & ex.Message & " " & ex.StackTrace)
         End Try
     End Sub
@@ -339,6 +342,7 @@ Partial Public Class frmMain
         Dim drW As DataTableReader = Results.CreateDataReader()
         If drW.HasRows Then
             MessageBox.Show("The data for this CD is already in the database.", "Data", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If strLocation = "Local" Or strLocation = "Demo" Then sqlConnection1.Close() Else sqlConnection2005.Close()
             Exit Sub
         End If
         btnARPSearch.Enabled = False
@@ -346,79 +350,86 @@ Partial Public Class frmMain
         ssInfo.Text = "Registering CD " & CD & "..."
         ssProgress.Visible = True
         My.Application.DoEvents()
-        For Each MyNode In MyNodelist
-            Dim TransID As String = MyNode.ChildNodes(0).InnerXml.Replace("'", "''")
-            Dim ID As Integer
-            Select Case strLocation
-                Case "Local"
-                    Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(4).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(5).InnerXml.Replace("'", "''") & "'," & CD & ")"
-                    ID = DBConn.SQL_CE_Execute_Scalar(Sqlstring, sqlConnection1)
-                Case "Demo"
-                    Dim FrontMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(4).InnerXml, enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                    Dim RearMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(5).InnerXml, enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                    Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
-                    Dim cmd As New SqlCeCommand(Sqlstring, sqlConnection1)
-                    cmd.Parameters.AddWithValue("@front", FrontMS)
-                    cmd.Parameters.AddWithValue("@rear", RearMS)
-                    cmd.ExecuteNonQuery()
-                    cmd = New SqlCeCommand("SELECT @@IDENTITY", sqlConnection1)
-                    ID = CInt(cmd.ExecuteScalar)
-                Case Else
-                    Dim FrontMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(4).InnerXml, key, vector, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                    Dim RearMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(5).InnerXml, key, vector, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                    Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
-                    Dim cmd As New SqlCommand(Sqlstring, sqlConnection2005)
-                    cmd.Parameters.AddWithValue("@front", FrontMS)
-                    cmd.Parameters.AddWithValue("@rear", RearMS)
-                    cmd.CommandTimeout = 600
-                    cmd.ExecuteNonQuery()
-                    cmd = New SqlCommand("SELECT @@IDENTITY", sqlConnection2005)
-                    ID = CInt(cmd.ExecuteScalar())
-            End Select
-            Dim NodeListDetail As XmlNodeList = MyNode.SelectNodes("CheckData/Field")
-            Dim DateProcessed As String = MyNode.ChildNodes(1).InnerXml
-            Dim DocType As Integer
-            Select Case DateProcessed
-                Case "Deposit"
-                    DocType = 0
-                Case "Check"
-                    DocType = 1
-                Case "Paid"
-                    DocType = 2
-            End Select
-            Dim CheckData As XmlNode
-            For Each CheckData In NodeListDetail
-                If IsNumeric(CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) And CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Length < 16 Then
-                    Sqlstring = "INSERT INTO ARP_Data (trans_id,field_name,field_value,doc_id,doc_type,number_value) VALUES ('" & TransID & "','" & CheckData.ChildNodes(0).InnerXml.Replace("'", "''") & "','" & CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Replace("'", "''") & "'," & ID & "," & DocType & "," & ToSqlNumber(CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & ")"
-                Else
-                    Sqlstring = "INSERT INTO ARP_Data (trans_id,field_name,field_value,doc_id,doc_type,number_value) VALUES ('" & TransID & "','" & CheckData.ChildNodes(0).InnerXml.Replace("'", "''") & "','" & CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Replace("'", "''") & "'," & ID & "," & DocType & ",0)"
-                End If
-                If strLocation = "Local" Or strLocation = "Demo" Then
-                    DBConn.SQL_CE_Execute_Connection_Open(Sqlstring, sqlConnection1)
-                Else
-                    DBConn.SQL_Execute_Connection_Open(Sqlstring, sqlConnection2005)
-                End If
+        Try
+            For Each MyNode In MyNodelist
+                Dim TransID As String = MyNode.ChildNodes(0).InnerXml.Replace("'", "''")
+                Dim ID As Integer
+                Select Case strLocation
+                    Case "Local"
+                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(4).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(5).InnerXml.Replace("'", "''") & "'," & CD & ")"
+                        ID = DBConn.SQL_CE_Execute_Scalar(Sqlstring, sqlConnection1)
+                    Case "Demo"
+                        Dim FrontMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(4).InnerXml, enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim RearMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(5).InnerXml, enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
+                        Dim cmd As New SqlCeCommand(Sqlstring, sqlConnection1)
+                        cmd.Parameters.AddWithValue("@front", FrontMS)
+                        cmd.Parameters.AddWithValue("@rear", RearMS)
+                        cmd.ExecuteNonQuery()
+                        cmd = New SqlCeCommand("SELECT @@IDENTITY", sqlConnection1)
+                        ID = CInt(cmd.ExecuteScalar)
+                    Case Else
+                        Dim FrontMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(4).InnerXml, key, vector, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim RearMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(5).InnerXml, key, vector, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
+                        Dim cmd As New SqlCommand(Sqlstring, sqlConnection2005)
+                        cmd.Parameters.AddWithValue("@front", FrontMS)
+                        cmd.Parameters.AddWithValue("@rear", RearMS)
+                        cmd.CommandTimeout = 600
+                        cmd.ExecuteNonQuery()
+                        cmd = New SqlCommand("SELECT @@IDENTITY", sqlConnection2005)
+                        ID = CInt(cmd.ExecuteScalar())
+                End Select
+                Dim NodeListDetail As XmlNodeList = MyNode.SelectNodes("CheckData/Field")
+                Dim DateProcessed As String = MyNode.ChildNodes(1).InnerXml
+                Dim DocType As Integer = 0
+                Select Case DateProcessed
+                    Case "Deposit"
+                        DocType = 0
+                    Case "Check"
+                        DocType = 1
+                    Case "Paid"
+                        DocType = 2
+                End Select
+                Dim CheckData As XmlNode
+                For Each CheckData In NodeListDetail
+                    If IsNumeric(CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) And CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Length < 16 Then
+                        Sqlstring = "INSERT INTO ARP_Data (trans_id,field_name,field_value,doc_id,doc_type,number_value) VALUES ('" & TransID & "','" & CheckData.ChildNodes(0).InnerXml.Replace("'", "''") & "','" & CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Replace("'", "''") & "'," & ID & "," & DocType & "," & ToSqlNumber(CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & ")"
+                    Else
+                        Sqlstring = "INSERT INTO ARP_Data (trans_id,field_name,field_value,doc_id,doc_type,number_value) VALUES ('" & TransID & "','" & CheckData.ChildNodes(0).InnerXml.Replace("'", "''") & "','" & CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Replace("'", "''") & "'," & ID & "," & DocType & ",0)"
+                    End If
+                    If strLocation = "Local" Or strLocation = "Demo" Then
+                        DBConn.SQL_CE_Execute_Connection_Open(Sqlstring, sqlConnection1)
+                    Else
+                        DBConn.SQL_Execute_Connection_Open(Sqlstring, sqlConnection2005)
+                    End If
+                    My.Application.DoEvents()
+                Next
+                ssProgress.Value += 1
                 My.Application.DoEvents()
             Next
-            ssProgress.Value += 1
+        Catch
+            ' A CD that fails part way is taken out again, so that it can be registered once more.
+            RemoveCDRows("ARP_Item", "ARP_Data", CD, If(strLocation = "Local" Or strLocation = "Demo", CType(sqlConnection1, Common.DbConnection), sqlConnection2005))
+            Throw
+        Finally
+            If strLocation = "Local" Or strLocation = "Demo" Then
+                sqlConnection1.Close()
+            Else
+                sqlConnection2005.Close()
+            End If
+            ssProgress.Visible = False
             My.Application.DoEvents()
-        Next
-        If strLocation = "Local" Or strLocation = "Demo" Then
-            sqlConnection1.Close()
-        Else
-            sqlConnection2005.Close()
-        End If
-        ssProgress.Visible = False
-        My.Application.DoEvents()
+            btnARPSearch.Enabled = True
+            btnARPAdvSearch.Enabled = True
+        End Try
         ssInfo.Text = "Done"
-        btnARPSearch.Enabled = True
-        btnARPAdvSearch.Enabled = True
         LoadARPGrid()
         GetDDAFromDB()
     End Sub
 
     Private Shared Function ToSqlNumber(value As String) As String
-        Return Decimal.Parse(value.Trim, NumberStyles.Float, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture)
+        Return SqlNumber(value)
     End Function
 
     Private Sub btnRegisterARPCD_Click(sender As Object, e As EventArgs) Handles btnRegisterARPCD.Click
@@ -426,6 +437,7 @@ Partial Public Class frmMain
             LoadARPFile("")
         Catch ex As Exception
             My.Utils.ExceptionLog(ex)
+            MessageBox.Show("An exception occurred: " & ex.Message)
         End Try
     End Sub
 

@@ -28,9 +28,9 @@ Partial Public Class frmMain
             doc.Load(New MemoryStream(enc.EncryptOrDecryptStream("db.txt", enc.CreateKey("ENCRYPTION_KEY_PLACEHOLDER"), enc.CreateIV("ENCRYPTION_IV_PLACEHOLDER"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray))
             SQLXML = doc.OuterXml
             Dim Auth As Xml.XmlNode = doc.SelectSingleNode("/Root/Authentication")
-            SQLConnectionString = "server=" & doc.SelectSingleNode("/Root/Server").InnerXml & ";database=" & doc.SelectSingleNode("/Root/Database").InnerXml &
-                If(Auth.ChildNodes(0).InnerXml = "SQL", ";uid=" & Auth.ChildNodes(1).InnerXml & ";pwd=" & Auth.ChildNodes(2).InnerXml,
-                   ";integrated security=SSPI;persist security info=False;Trusted_Connection=yes")
+            Dim SQLAuth As Boolean = Auth.ChildNodes(0).InnerText = "SQL"
+            SQLConnectionString = frmDB.ConnectionString(doc.SelectSingleNode("/Root/Server").InnerText, doc.SelectSingleNode("/Root/Database").InnerText,
+                If(SQLAuth, Auth.ChildNodes(1).InnerText, Nothing), If(SQLAuth, Auth.ChildNodes(2).InnerText, Nothing))
         End If
 
         My.Application.DoEvents()
@@ -307,19 +307,19 @@ Partial Public Class frmMain
         ' Indexes are 1-based and stop at CheckCol.Count or CouponCol.Count. Moving to another
         ' item always opens it on side 0, whatever side was showing, and Flip goes on from there.
         If ActiveImage = 1 Then
-            If CheckCol.Count = CheckIndex Then Exit Sub
+            If CheckCol.Count <= CheckIndex Then Exit Sub
             CheckIndex = CShort(CheckIndex + 1)
             CheckSide = 0
             ShowARPCheckImages(CheckIndex, 0, CDDrive)
 
         ElseIf ActiveImage = 3 Then
-            If CheckCol.Count = CheckIndex Then Exit Sub
+            If CheckCol.Count <= CheckIndex Then Exit Sub
             CheckIndex = CShort(CheckIndex + 1)
             CheckSide = 0
             ShowLbxCheckImages(CheckIndex, 0, CDDrive)
 
         ElseIf ActiveImage = 4 Then
-            If CouponCol.Count = CouponIndex Then Exit Sub
+            If CouponCol.Count <= CouponIndex Then Exit Sub
             CouponIndex = CShort(CouponIndex + 1)
             CouponSide = 0
             ShowLbxCouponImages(CouponIndex, 0, CDDrive)
@@ -472,8 +472,11 @@ Partial Public Class frmMain
                         ' Entries whose resolved path falls outside Extract, such as "..\x.txt",
                         ' are skipped without extracting; existing files at allowed paths are
                         ' overwritten.
+                        ' A folder entry (its name is empty) only makes its folder; a file in a
+                        ' subfolder gets its folder made first.
                         If destinationPath.StartsWith(extractRoot, StringComparison.OrdinalIgnoreCase) Then
-                            entry.ExtractToFile(destinationPath, True)
+                            Directory.CreateDirectory(Path.GetDirectoryName(destinationPath))
+                            If entry.Name <> "" Then entry.ExtractToFile(destinationPath, True)
                         End If
                         My.Application.DoEvents()
                     Next
@@ -629,16 +632,16 @@ Partial Public Class frmMain
         Try
 
             ' The extract step empties Extract before LoadLBXFile reads from it, so only the files
-            ' just unpacked are loaded.
-            ExtractZipFile("")
-            LoadLBXFile(My.Utils.GetDataDirectory() & "\Extract\")
+            ' just unpacked are loaded; a cancelled or failed extract loads nothing.
+            If ExtractZipFile("") Then LoadLBXFile(My.Utils.GetDataDirectory() & "\Extract\")
 
         Catch ex As Exception
-            ' Failures are appended to one log file per day, named with the day in dd-MMM-yyyy
-            ' form, with each entry stamped to the second.
-            Dim path As String = String.Format("C:\LbxExceptionLog_{0:dd-MMM-yyyy}.txt", DateTime.Today)
+            ' Failures are appended to one log file per day in the data directory, named with the
+            ' day in dd-MMM-yyyy form, with each entry stamped to the second; the user is told.
+            Dim path As String = String.Format(My.Utils.GetDataDirectory() & "\LbxExceptionLog_{0:dd-MMM-yyyy}.txt", DateTime.Today)
 
             File.AppendAllText(path, String.Format("{0:dd-MMM-yyyy HH:mm:ss}: {1}{2}", DateTime.Now, ex.Message.ToString, Environment.NewLine))
+            MessageBox.Show("An exception occurred: " & ex.Message)
         End Try
     End Sub
 End Class

@@ -26,11 +26,25 @@ Partial Public Class frmMain
     End Function
 
     Private Shared Function SqlNumber(ByVal value As String) As String
-        ' Throws on text that is not a number. NumberStyles.Float allows no thousands separator,
-        ' so "1,234" fails. Invariant culture keeps "." as the decimal mark, so " 12.50 " becomes
-        ' "12.50".
-        Return Decimal.Parse(value.Trim, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture)
+        ' Throws on text that is not a number. CDec reads what IsNumeric accepts ("$1,234.50",
+        ' "(12)", "12-", "&H1F"), and the result is written with "." as the decimal mark, so
+        ' " 12.50 " becomes "12.50".
+        Return CDec(value).ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
+
+    ' Takes out the rows of a CD whose registering failed part way, so that it can be registered again.
+    Private Shared Sub RemoveCDRows(ByVal ItemTable As String, ByVal DataTable As String, ByVal CDNumber As Integer, ByVal Conn As DbConnection)
+        For Each sql As String In {"DELETE FROM " & DataTable & " WHERE doc_id IN (SELECT id FROM " & ItemTable & " WHERE cd_no = @cd_no)",
+                                   "DELETE FROM " & ItemTable & " WHERE cd_no = @cd_no"}
+            Dim cmd As DbCommand = Conn.CreateCommand()
+            cmd.CommandText = sql
+            Dim cdNo As DbParameter = cmd.CreateParameter()
+            cdNo.ParameterName = "@cd_no"
+            cdNo.Value = CDNumber
+            cmd.Parameters.Add(cdNo)
+            cmd.ExecuteNonQuery()
+        Next
+    End Sub
 
     Private Sub LoadLBXFile(ByVal FilePath As String)
         My.Application.DoEvents()
@@ -132,84 +146,92 @@ Partial Public Class frmMain
             End If
             Dim strFile1 As String = ""
             Dim LastID As Long = 0
-            For Each node As Xml.XmlNode In nodes
-                ' trans_id is repeated on every Data row of this document besides the doc_id link.
-                Dim trans_id As String = node.ChildNodes(0).InnerXml
-                If SQLLocation = "Local" Then
-                    ' Local stores only the image file names, and the images stay encrypted on the
-                    ' CD or folder. Local viewing therefore decrypts from CDDrive again and needs
-                    ' the source present. Demo and server store the decrypted bytes instead.
-                    strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "','" & SqlText(node.ChildNodes(4).InnerXml) & "','" & SqlText(node.ChildNodes(5).InnerXml) & "'," & CStr(CDNumber) & ")"
-                    LastID = SQL.SQL_CE_Execute_Scalar(strSelect, src_connection)
-                ElseIf SQLLocation = "Demo" Then
-                    Dim Front() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                    Dim Rear() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+            Try
+                For Each node As Xml.XmlNode In nodes
+                    ' trans_id is repeated on every Data row of this document besides the doc_id link.
+                    Dim trans_id As String = node.ChildNodes(0).InnerXml
+                    If SQLLocation = "Local" Then
+                        ' Local stores only the image file names, and the images stay encrypted on the
+                        ' CD or folder. Local viewing therefore decrypts from CDDrive again and needs
+                        ' the source present. Demo and server store the decrypted bytes instead.
+                        strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "','" & SqlText(node.ChildNodes(4).InnerXml) & "','" & SqlText(node.ChildNodes(5).InnerXml) & "'," & CStr(CDNumber) & ")"
+                        LastID = SQL.SQL_CE_Execute_Scalar(strSelect, src_connection)
+                    ElseIf SQLLocation = "Demo" Then
+                        Dim Front() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim Rear() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
 
-                    strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
-                    Dim cmd As New SqlCeCommand(strSelect, src_connection)
+                        strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
+                        Dim cmd As New SqlCeCommand(strSelect, src_connection)
 
-                    cmd.Parameters.AddWithValue("@front", Front)
-                    cmd.Parameters.AddWithValue("@rear", Rear)
+                        cmd.Parameters.AddWithValue("@front", Front)
+                        cmd.Parameters.AddWithValue("@rear", Rear)
 
-                    cmd.ExecuteNonQuery()
-                    ' The identity is read on the same open connection straight after the insert.
-                    ' It becomes doc_id for this document's Data rows.
-                    cmd = New SqlCeCommand("SELECT @@IDENTITY", src_connection)
-                    LastID = CLng(cmd.ExecuteScalar)
-                Else
-
-                    Dim Front() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                    Dim Rear() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-
-                    strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
-                    Dim cmd As New SqlCommand(strSelect, cn)
-
-                    cmd.Parameters.AddWithValue("@front", Front)
-                    cmd.Parameters.AddWithValue("@rear", Rear)
-                    ' 6000 seconds, i.e. 100 minutes, for inserts carrying both images.
-                    cmd.CommandTimeout = 6000
-
-                    cmd.ExecuteNonQuery()
-                    ' The identity is read on the same open connection straight after the insert.
-                    ' It becomes doc_id for this document's Data rows.
-                    cmd = New SqlCommand("SELECT @@IDENTITY", cn)
-                    LastID = CLng(cmd.ExecuteScalar)
-                End If
-
-                Dim CheckData As XmlNodeList = node.SelectNodes("CheckData/Field")
-                For Each field As Xml.XmlNode In CheckData
-                    ' The value is cleaned by dropping "$" and "," and turning "?" into "0", so
-                    ' "$1,2?4.50" becomes "1204.50". Only a numeric result shorter than 16
-                    ' characters goes into number_value. Anything else stores 0 there, and
-                    ' field_value always keeps the cleaned text.
-                    If IsNumeric(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) And field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Length < 16 Then
-                        ' The number is spliced in unquoted, so it relies on the IsNumeric and
-                        ' length test above.
-                        strSelect = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & "," & field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0") & ")"
+                        cmd.ExecuteNonQuery()
+                        ' The identity is read on the same open connection straight after the insert.
+                        ' It becomes doc_id for this document's Data rows.
+                        cmd = New SqlCeCommand("SELECT @@IDENTITY", src_connection)
+                        LastID = CLng(cmd.ExecuteScalar)
                     Else
-                        strSelect = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & ",0)"
-                    End If
-                    If SQLLocation = "Local" Or SQLLocation = "Demo" Then
-                        SQL.SQL_CE_Execute_Connection_Open(strSelect, src_connection)
-                    Else
-                        SQL.SQL_Execute_Connection_Open(strSelect, cn)
+
+                        Dim Front() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim Rear() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+
+                        strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
+                        Dim cmd As New SqlCommand(strSelect, cn)
+
+                        cmd.Parameters.AddWithValue("@front", Front)
+                        cmd.Parameters.AddWithValue("@rear", Rear)
+                        ' 6000 seconds, i.e. 100 minutes, for inserts carrying both images.
+                        cmd.CommandTimeout = 6000
+
+                        cmd.ExecuteNonQuery()
+                        ' The identity is read on the same open connection straight after the insert.
+                        ' It becomes doc_id for this document's Data rows.
+                        cmd = New SqlCommand("SELECT @@IDENTITY", cn)
+                        LastID = CLng(cmd.ExecuteScalar)
                     End If
 
+                    Dim CheckData As XmlNodeList = node.SelectNodes("CheckData/Field")
+                    For Each field As Xml.XmlNode In CheckData
+                        ' The value is cleaned by dropping "$" and "," and turning "?" into "0", so
+                        ' "$1,2?4.50" becomes "1204.50". Only a numeric result shorter than 16
+                        ' characters goes into number_value. Anything else stores 0 there, and
+                        ' field_value always keeps the cleaned text.
+                        If IsNumeric(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) And field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Length < 16 Then
+                            ' The number goes in as SqlNumber writes it, so a value that IsNumeric
+                            ' accepts in another notation, such as "(12)" or "12-", is still a number.
+                            strSelect = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & "," & SqlNumber(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & ")"
+                        Else
+                            strSelect = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & ",0)"
+                        End If
+                        If SQLLocation = "Local" Or SQLLocation = "Demo" Then
+                            SQL.SQL_CE_Execute_Connection_Open(strSelect, src_connection)
+                        Else
+                            SQL.SQL_Execute_Connection_Open(strSelect, cn)
+                        End If
+
+                    Next
+                    ' Advances once per Document, matching Maximum set from nodes.Count.
+                    ssProgress.Value += 1
+                    My.Application.DoEvents()
                 Next
-                ' Advances once per Document, matching Maximum set from nodes.Count.
-                ssProgress.Value += 1
+            Catch
+                ' A CD that fails part way is taken out again, so that it can be registered once more.
+                RemoveCDRows("Item", "Data", CDNumber, If(SQLLocation = "Local" Or SQLLocation = "Demo", CType(src_connection, DbConnection), cn))
+                Throw
+            Finally
+                If SQLLocation = "Local" Or SQLLocation = "Demo" Then
+                    src_connection.Close()
+                Else
+                    cn.Close()
+                End If
+                ssProgress.Visible = False
                 My.Application.DoEvents()
-            Next
-            If SQLLocation = "Local" Or SQLLocation = "Demo" Then
-                src_connection.Close()
-            Else
-                cn.Close()
-            End If
-            ssProgress.Visible = False
+                btnLbxSearch.Enabled = True
+                btnLbxAdvSearch.Enabled = True
+            End Try
             ssInfo.Text = "Done"
             My.Application.DoEvents()
-            btnLbxSearch.Enabled = True
-            btnLbxAdvSearch.Enabled = True
             LoadLockboxGrid()
             GetLbxFromDB()
         End If
@@ -226,7 +248,8 @@ Partial Public Class frmMain
             If node.ChildNodes.Count = 9 Then
                 Continue For
             Else
-                node.InsertAfter(option_element, node.FirstChild)
+                ' Each Document gets its own copy; inserting the one node again would move it.
+                node.InsertAfter(option_element.CloneNode(True), node.FirstChild)
             End If
         Next
 
@@ -236,10 +259,11 @@ Partial Public Class frmMain
         Try
             LoadLBXFile("")
         Catch ex As Exception
-            ' One log file per day in the root of C:, appended to on each failure. Only the
-            ' message is written.
-            Dim LogFileName = String.Format("C:\LbxExceptionLog_{0:dd-MMM-yyyy}.txt", DateTime.Today)
+            ' One log file per day in the data directory, appended to on each failure. Only the
+            ' message is written, and the user is told.
+            Dim LogFileName = String.Format(My.Utils.GetDataDirectory() & "\LbxExceptionLog_{0:dd-MMM-yyyy}.txt", DateTime.Today)
             File.AppendAllText(LogFileName, String.Format("{0:dd-MMM-yyyy HH:mm:ss}: {1}{2}", DateTime.Now, ex.Message.ToString, Environment.NewLine))
+            MessageBox.Show("An exception occurred: " & ex.Message)
         End Try
 
     End Sub

@@ -184,18 +184,18 @@ Partial Public Class frmMain
         sql.Append("SELECT DISTINCT trans_id FROM Data WHERE ")
         If IsNumeric(txtLbxLowAmount.Text) And IsNumeric(txtLbxHighAmount.Text) Then
             sql.Append("(trans_id IN (SELECT trans_id FROM Data WHERE ")
-            sql.Append("(number_value BETWEEN " & txtLbxLowAmount.Text & " AND " & txtLbxHighAmount.Text & ")" & " AND (field_name = 'Check Amount'))) AND ")
+            sql.Append("(number_value BETWEEN " & SqlNumber(txtLbxLowAmount.Text) & " AND " & SqlNumber(txtLbxHighAmount.Text) & ")" & " AND (field_name = 'Check Amount'))) AND ")
         ElseIf IsNumeric(txtLbxLowAmount.Text) = True Then
             sql.Append("(trans_id IN (SELECT trans_id FROM Data WHERE ")
-            sql.Append("(number_value = " & txtLbxLowAmount.Text & ")" & " AND (field_name = 'Check Amount'))) AND ")
+            sql.Append("(number_value = " & SqlNumber(txtLbxLowAmount.Text) & ")" & " AND (field_name = 'Check Amount'))) AND ")
         End If
 
         If IsNumeric(txtLbxLowCheck.Text) And IsNumeric(txtLbxHighCheck.Text) Then
             sql.Append("(trans_id IN (SELECT trans_id FROM Data WHERE ")
-            sql.Append("(number_value BETWEEN " & txtLbxLowCheck.Text & " AND " & txtLbxHighCheck.Text & ")" & " AND (field_name = 'Check Number'))) AND ")
+            sql.Append("(number_value BETWEEN " & SqlNumber(txtLbxLowCheck.Text) & " AND " & SqlNumber(txtLbxHighCheck.Text) & ")" & " AND (field_name = 'Check Number'))) AND ")
         ElseIf IsNumeric(txtLbxLowCheck.Text) = True Then
             sql.Append("(trans_id IN (SELECT trans_id FROM Data WHERE ")
-            sql.Append("(number_value = " & txtLbxLowCheck.Text & ")" & " AND (field_name = 'Check Number'))) AND ")
+            sql.Append("(number_value = " & SqlNumber(txtLbxLowCheck.Text) & ")" & " AND (field_name = 'Check Number'))) AND ")
         End If
 
         If chkLbxDateSearch.Checked = True Then
@@ -244,7 +244,7 @@ Partial Public Class frmMain
             ds = db.SQL_CE_Data_Reader(mySql, ConnectCE)
         Else
             ConnectCE = SQLConnectionString
-            ds = db.SQL_Data_Reader(mySql.Replace("REAL", "MONEY"), ConnectCE)
+            ds = db.SQL_Data_Reader(mySql.Replace("CONVERT(REAL,", "CONVERT(MONEY,"), ConnectCE)
         End If
 
         If ds.Tables.Count = 0 Then
@@ -268,6 +268,7 @@ Partial Public Class frmMain
         If rowCount = 0 Then
             ssInfo.Text = "Your search found 0 items."
             Application.DoEvents()
+            LoadingGrid = False
             Exit Sub
         End If
 
@@ -364,6 +365,7 @@ skip:
             Application.DoEvents()
         Loop
         rd.Close()
+        If connect IsNot Nothing Then connect.Close()
         InteruptLoading = False
         ssProgress.Visible = False
         If chkCO.Checked = True Then

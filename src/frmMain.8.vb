@@ -21,7 +21,7 @@ Partial Public Class frmMain
 
         ' CurrentRow must be set. The current cell is moved first, so CurrentRow.Index already
         ' points at the new row when it is passed on.
-        If dgvLbxItems.CurrentRow.Index > 0 Then
+        If dgvLbxItems.CurrentRow IsNot Nothing AndAlso dgvLbxItems.CurrentRow.Index > 0 Then
 
             dgvLbxItems.CurrentCell = dgvLbxItems.Rows.Item(dgvLbxItems.CurrentRow.Index - 1).Cells(3)
 
@@ -40,7 +40,7 @@ Partial Public Class frmMain
 
         ' The last row is Rows.Count - 1, so the next button does nothing on the final
         ' transaction.
-        If dgvLbxItems.CurrentRow.Index < dgvLbxItems.Rows.Count - 1 Then
+        If dgvLbxItems.CurrentRow IsNot Nothing AndAlso dgvLbxItems.CurrentRow.Index < dgvLbxItems.Rows.Count - 1 Then
 
             dgvLbxItems.CurrentCell = dgvLbxItems.Rows.Item(dgvLbxItems.CurrentRow.Index + 1).Cells(3)
 
@@ -53,6 +53,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub LbxDisplaySelectedItem(ByVal Row As Integer)
+        ' The loops below call DoEvents, so a Next or Previous click while an item is loading
+        ' would start another display into the same grid; it is let go instead.
+        If LoadingItem Then Exit Sub
+        LoadingItem = True
         Try
 
             'get the images into the collections.
@@ -203,6 +207,7 @@ Partial Public Class frmMain
                     xr2 = New StreamReader(msFile)
                     XMLTest.LoadXml(xr2.ReadToEnd)
                     CheckCD = XMLTest.GetElementsByTagName("CD").Item(0).InnerXml
+                    CurrentCD = CheckCD
                     xr2.Close()
                     msFile.Close()
 
@@ -216,110 +221,106 @@ Partial Public Class frmMain
 
             ElseIf SQLLocation = "Demo" Then
                 ConnectString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=<database-password>;SSCE:Max Database Size=4091"
-                Dim cn As New SqlCeConnection(ConnectString)
-                cn.Open()
-                Dim cmd As New SqlCeCommand(SQLString, cn)
-                Dim dr As SqlCeDataReader
-                dr = cmd.ExecuteReader
-                While dr.Read
+                Using cn As New SqlCeConnection(ConnectString)
+                    cn.Open()
+                    Dim cmd As New SqlCeCommand(SQLString, cn)
+                    Dim dr As SqlCeDataReader
+                    dr = cmd.ExecuteReader
+                    While dr.Read
 
 
-                    ' Images are stored in the database here, so an image entry and its detail row
-                    ' are both started when doc_id changes.
-                    If P <> dr.GetInt64(5) Then
-                        AllImageBytes = New ImageBytes
-                        AllImageBytes.FrontImage = dr.GetSqlBinary(0)
-                        AllImageBytes.RearImage = dr.GetSqlBinary(1)
+                        ' Images are stored in the database here, so an image entry and its detail row
+                        ' are both started when doc_id changes.
+                        If P <> dr.GetInt64(5) Then
+                            AllImageBytes = New ImageBytes
+                            AllImageBytes.FrontImage = dr.GetSqlBinary(0)
+                            AllImageBytes.RearImage = dr.GetSqlBinary(1)
 
-                        If dr.GetString(2) = "Check" Then
-                            CheckCol.Add(AllImageBytes)
-                            I_Check = I_Check + 1
-                            SwitchCheck = True
-                        Else
-                            CouponCol.Add(AllImageBytes)
-                            SwitchCoupon = True
-                            I_Coupon = I_Coupon + 1
+                            If dr.GetString(2) = "Check" Then
+                                CheckCol.Add(AllImageBytes)
+                                I_Check = I_Check + 1
+                                SwitchCheck = True
+                            Else
+                                CouponCol.Add(AllImageBytes)
+                                SwitchCoupon = True
+                                I_Coupon = I_Coupon + 1
+                            End If
+
+                            i2 = i2 + 1
+                            dgvLbxDetail.Rows.Add()
+                            P = dr.GetInt64(5)
+                            If dr.GetString(2) = "Check" Then
+                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Check
+                            Else
+                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Coupon
+                            End If
+                            dgvLbxDetail.Rows.Item(i2).Cells(0).Value = dr.GetString(2).Trim
                         End If
 
-                        i2 = i2 + 1
-                        dgvLbxDetail.Rows.Add()
-                        P = dr.GetInt64(5)
-                        If dr.GetString(2) = "Check" Then
-                            dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Check
+                        If InStr(dr.GetString(3), "Amount") <> 0 Then
+                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
                         Else
-                            dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Coupon
+                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
                         End If
-                        dgvLbxDetail.Rows.Item(i2).Cells(0).Value = dr.GetString(2).Trim
-                    End If
+                    End While
 
-                    If InStr(dr.GetString(3), "Amount") <> 0 Then
-                        dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
-                    Else
-                        dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
-                    End If
-                End While
-
-                dr.Close()
-                cn.Close()
+                    dr.Close()
+                    cn.Close()
+                End Using
             Else
                 ConnectString = SQLConnectionString
 
-                Dim cn As New SqlConnection(ConnectString)
+                Using cn As New SqlConnection(ConnectString)
 
-                cn.Open()
+                    cn.Open()
 
-                Dim cmd As New SqlCommand(SQLString, cn)
-                Dim dr As SqlDataReader
+                    Dim cmd As New SqlCommand(SQLString, cn)
+                    Dim dr As SqlDataReader
 
-                Dim bString() As Byte = {0, 0}
-
-                dr = cmd.ExecuteReader
-                Application.DoEvents()
-
-                While dr.Read
-                    ' A new image entry starts only when the front image's byte length differs
-                    ' from the previous row's. ReDim bString(n) makes n+1 elements, so Length - 1
-                    ' equals the last length seen. For example, after a 5000-byte front image,
-                    ' bString has 5001 elements. The initial {0, 0} gives 1.
-                    If bString.Length - 1 <> dr.GetSqlBinary(0).Length Then
-                        AllImageBytes = New ImageBytes
-                        AllImageBytes.FrontImage = dr.GetSqlBinary(0)
-                        AllImageBytes.RearImage = dr.GetSqlBinary(1)
-                        If dr.GetString(2) = "Check" Then
-                            CheckCol.Add(AllImageBytes)
-                            I_Check = I_Check + 1
-                            SwitchCheck = True
-                        Else
-                            CouponCol.Add(AllImageBytes)
-                            SwitchCoupon = True
-                            I_Coupon = I_Coupon + 1
-                        End If
-                        ReDim bString(dr.GetSqlBinary(0).Length)
-                    End If
-
-                    If P <> dr.GetInt64(5) Then 'Item.ID
-                        i2 = i2 + 1
-                        dgvLbxDetail.Rows.Add()
-                        P = dr.GetInt64(5)
-                        If dr.GetString(2) = "Check" Then
-                            dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Check
-                        Else
-                            dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Coupon
-                        End If
-                        dgvLbxDetail.Rows.Item(i2).Cells(0).Value = dr.GetString(2).Trim
-                    End If
-
-                    If InStr(dr.GetString(3), "Amount") <> 0 Then
-                        dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
-                    Else
-                        dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
-                    End If
+                    dr = cmd.ExecuteReader
                     Application.DoEvents()
 
-                End While
-                dr.Close()
-                cn.Close()
-                bString = Nothing
+                    While dr.Read
+                        ' A new image entry starts when doc_id changes, as in the Demo branch; P is
+                        ' moved on below, where the detail row is started.
+                        If P <> dr.GetInt64(5) Then
+                            AllImageBytes = New ImageBytes
+                            AllImageBytes.FrontImage = dr.GetSqlBinary(0)
+                            AllImageBytes.RearImage = dr.GetSqlBinary(1)
+                            If dr.GetString(2) = "Check" Then
+                                CheckCol.Add(AllImageBytes)
+                                I_Check = I_Check + 1
+                                SwitchCheck = True
+                            Else
+                                CouponCol.Add(AllImageBytes)
+                                SwitchCoupon = True
+                                I_Coupon = I_Coupon + 1
+                            End If
+                        End If
+
+                        If P <> dr.GetInt64(5) Then 'Item.ID
+                            i2 = i2 + 1
+                            dgvLbxDetail.Rows.Add()
+                            P = dr.GetInt64(5)
+                            If dr.GetString(2) = "Check" Then
+                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Check
+                            Else
+                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Coupon
+                            End If
+                            dgvLbxDetail.Rows.Item(i2).Cells(0).Value = dr.GetString(2).Trim
+                        End If
+
+                        If InStr(dr.GetString(3), "Amount") <> 0 Then
+                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
+                        Else
+                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
+                        End If
+                        Application.DoEvents()
+
+                    End While
+                    dr.Close()
+                    cn.Close()
+                End Using
             End If
 
             ' ActiveImage 3 goes with Panel1 highlighted; the coupon-only case below switches to 4
@@ -361,6 +362,9 @@ Partial Public Class frmMain
             If (CheckCol.Count > 1) Or (CouponCol.Count > 1) Then
                 btnLbxNextImage.Enabled = True
                 btnLbxPrevImage.Enabled = True
+            Else
+                btnLbxNextImage.Enabled = False
+                btnLbxPrevImage.Enabled = False
             End If
 
             btnLbxZoom.Enabled = True
@@ -372,6 +376,8 @@ Partial Public Class frmMain
             Application.DoEvents()
 
         Catch ex As Exception
+        Finally
+            LoadingItem = False
         End Try
 
     End Sub
@@ -433,7 +439,11 @@ Partial Public Class frmMain
             Dim c As New SqlCeCommand(SQLString, cn)
             Dim da As New SqlCeDataAdapter
             da.SelectCommand = c
-            da.Fill(ds)
+            Try
+                da.Fill(ds)
+            Finally
+                cn.Close()
+            End Try
         Else
 
             ConnectString = SQLConnectionString

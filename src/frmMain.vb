@@ -86,6 +86,8 @@ Partial Public Class frmMain
     ''' A Boolean field that starts as False.
     ''' </summary>
     Private LoadingGrid As Boolean
+    ' True while LbxDisplaySelectedItem fills the detail grid and the image lists.
+    Private LoadingItem As Boolean
 #End Region
 
 End Class

@@ -51,10 +51,12 @@ Public Class frmNewPassword
             Exit Sub
         End If
         Dim HasNumber As Boolean = False
+        Dim HasLetter As Boolean = False
         For i As Integer = 0 To txtPass1.Text.Length - 1
             If Char.IsDigit(txtPass1.Text, i) = True Then HasNumber = True
+            If Char.IsLetter(txtPass1.Text, i) = True Then HasLetter = True
         Next
-        If HasNumber = False Then
+        If HasNumber = False Or HasLetter = False Then
             MessageBox.Show("The password must contain at least one letter and one number.", "Incorrect Password", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             ClearTextBox()
             Exit Sub

@@ -155,7 +155,10 @@ Public Class AdminExportTests
                    AdminCode(Sub(a)
                                  AddUser(a, "bob", "secret12")
                                  AddUser(a, "carol", "secret12")
+                                 ' A remote server that can't be reached is reported; the local change stands.
+                                 Forms.frmMain.SQLConnectionString = "Data Source=127.0.0.1,1;Initial Catalog=none;User ID=sa;Password=none"
                                  SetType(a, "bob", "Administrator")
+                                 Forms.frmMain.SQLConnectionString = ""
                                  AnswerWith = "Yes"
                                  DeleteUser(a, "carol")
                                  AnswerWith = Nothing
@@ -174,6 +177,19 @@ Public Class AdminExportTests
         Assert.Equal("Administrator", type)
         Assert.True(canAdd)
         Assert.Equal("bob/Administrator", seen)
+        Assert.Contains("No Connection: OK", Answered)
+        ' In demo mode the users listed are Demo.sdf's, and a type changed there is stored there.
+        RunSta(Sub()
+                   Dim main = LoggedIn("Demo")
+                   Dim db As New clsDBconn
+                   db.SQL_CE_Execute("INSERT INTO Users (user_name,password,user_type) VALUES ('dana','secret12','User')", "DataSource=" & DataDir & "\Demo.sdf")
+                   Dialog(Forms.frmAdmin, Sub(a)
+                                              SetType(a, "dana", "Administrator")
+                                              a.Close()
+                                          End Sub, Sub() Click(main, "btnLbxAddUsers_Click"))
+               End Sub)
+        Assert.Equal("dana/Administrator", Rows("Demo.sdf", "SELECT user_name, user_type FROM Users"))
+        Assert.Equal("", Rows("ARP.sdf", "SELECT user_name, user_type FROM Users WHERE user_name = 'dana'"))
     End Sub
 
     <Fact>

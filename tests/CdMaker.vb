@@ -7,7 +7,7 @@ Imports ARP_Viewer
 Public Class TestDoc
     Public Trans As String
     Public DocType As String
-    Public Sequence As Integer = 1
+    Public Sequence As Object = 1
     Public ProcessDate As String = "01/15/2024"
     Public Batch As String = "1"
     Public Fields As New Dictionary(Of String, String)

@@ -1,3 +1,4 @@
+Imports System.IO.Compression
 Imports ARP_Viewer
 
 ' Issues 3 and 6: the local database files (Local: ARP.sdf and Lockbox.sdf, Demo: Demo.sdf) through the
@@ -138,7 +139,8 @@ Public Class LocalDemoTests
                    RegisterZip(main, "arp", MakeCd("arp", 6, Code(location),
                        Doc("A1", "Deposit", "01/10/2024", "Deposit Amount", "500.00", "DDA Account", "111"),
                        Doc("A2", "Check", "01/10/2024", "Check Amount", "75.25", "Check Number", "501", "Check Account Number", "9", "DDA Account", "111"),
-                       Doc("A3", "Paid", "02/15/2024", "Check Amount", "80.00", "Check Number", "502", "Check Account Number", "9", "DDA Account", "222")))
+                       Doc("A3", "Paid", "02/15/2024", "Check Amount", "80.00", "Check Number", "502", "Check Account Number", "9", "DDA Account", "222"),
+                       Doc("A4", "Stub", "03/15/2024", "Check Amount", "95.00", "DDA Account", "333")))
                    Dim ids = Function() String.Join(",", main.dgvARPItems.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CInt(r.Cells(0).Value)).OrderBy(Function(i) i))
                    main.txtARPLowAmount.Text = "70"
                    main.txtARPHighAmount.Text = "90"
@@ -147,6 +149,11 @@ Public Class LocalDemoTests
                    main.cboType.SelectedIndex = 1
                    CallPrivate(main, "ARPSearch")
                    Assert.Equal("3", ids())
+                   ' A4, a Stub right after the Paid A3, does not take A3's type.
+                   main.txtARPHighAmount.Text = "100"
+                   CallPrivate(main, "ARPSearch")
+                   Assert.Equal("3", ids())
+                   main.txtARPHighAmount.Text = "90"
                    main.cboType.SelectedIndex = 2
                    CallPrivate(main, "ARPSearch")
                    Assert.Equal("2", ids())
@@ -214,5 +221,52 @@ Public Class LocalDemoTests
                    CallPrivate(main, "ARPDisplaySelectedItem", 0)
                    Assert.Equal(ImageWidth(3), main.imgARP2.FileWith)
                End Sub)
+    End Sub
+
+    ' A CD that fails part way (its second Document's sequence is no number), registered from the
+    ' menu, is reported and logged, leaves none of its rows and the search buttons usable, and
+    ' registers once it is mended.
+    <Fact>
+    Public Sub CdThatFailsPartWayIsReportedAndLeavesNothing()
+        FreshDatabases()
+        Dim enabled As New List(Of Boolean), reported As New List(Of String)
+        Said.Clear()
+        RunSta(Sub()
+                   Dim main = LoginAt("Local")
+                   For Each kind In {"lockbox", "arp"}
+                       PickFile(MakeCd(kind, 15, "ACME", Doc("T1", "Check", "01/10/2024", "Check Amount", "10.00"),
+                                       New TestDoc With {.Trans = "T2", .DocType = "Check", .Sequence = "x"}))
+                       Click(main, If(kind = "lockbox", "btnRegisterLockboxFile_Click", "btnRegisterARPFile_Click"))
+                       reported.Add(Said.Last())
+                       enabled.Add(If(kind = "lockbox", main.btnLbxSearch.Enabled And main.btnLbxAdvSearch.Enabled, main.btnARPSearch.Enabled And main.btnARPAdvSearch.Enabled))
+                       PickFile(MakeCd(kind, 15, "ACME", Doc("T3", "Check", "01/10/2024", "Check Amount", "20.00")))
+                       Click(main, If(kind = "lockbox", "btnRegisterLockboxFile_Click", "btnRegisterARPFile_Click"))
+                   Next
+               End Sub)
+        Assert.All(reported, Sub(r) Assert.Contains("An exception occurred", r))
+        Assert.Equal({True, True}, enabled)
+        Assert.Equal("15/T3", Rows("Lockbox.sdf", "SELECT cd_no, trans_id FROM Item"))
+        Assert.Equal("15/T3", Rows("ARP.sdf", "SELECT cd_no, trans_id FROM ARP_Item"))
+        Assert.Equal("T3/Check Amount", Rows("ARP.sdf", "SELECT trans_id, field_name FROM ARP_Data WHERE field_name = 'Check Amount'"))
+        ' The failure is logged in the data directory, stamped with the time it happened.
+        Dim logged = File.ReadAllLines(Path.Combine(DataDir, String.Format("ArpExceptionLog_{0:dd-MMM-yyyy}.txt", Date.Today))).Last()
+        Assert.InRange(Date.ParseExact(logged.Substring(0, 20), "dd-MMM-yyyy HH:mm:ss", Globalization.CultureInfo.CurrentCulture), Date.Now.AddMinutes(-5), Date.Now)
+    End Sub
+
+    ' A zip that also holds folders (a folder entry and a file in it) registers as one without them.
+    <Fact>
+    Public Sub ZipWithFoldersRegisters()
+        FreshDatabases()
+        RunSta(Sub()
+                   Dim main = LoginAt("Local")
+                   Dim zip = LockboxCd(16, "ACME")
+                   Using z = ZipFile.Open(zip, ZipArchiveMode.Update)
+                       z.CreateEntry("notes/")
+                       z.CreateEntry("notes/readme.txt")
+                   End Using
+                   Assert.True(frmMain.ExtractZipFile(zip))
+                   CallPrivate(main, "LoadLBXFile", DataDir & "\Extract\")
+               End Sub)
+        Assert.Equal("16/T1,16/T1", Rows("Lockbox.sdf", "SELECT cd_no, trans_id FROM Item"))
     End Sub
 End Class

@@ -48,9 +48,12 @@ Public Class RemoteTests
         Return f
     End Function
 
+    ' The database's name holds an "&", which the saved connection keeps as text. At the next start
+    ' the server search finds nothing (SQLSERVER_PORTS names no port), and the saved server is
+    ' still shown.
     <Fact>
     Public Sub CreatedDatabaseIsListedTestedAndSavedForTheNextStart()
-        Dim name = DbName.Replace("_", " ")
+        Dim name = DbName.Replace("_", " ") & "&Co", db = DbName & "&Co"
         Dim listed As New List(Of Object), restored As String = Nothing, saved As String = Nothing
         RunSta(Sub()
                    CreateDb(name)
@@ -60,26 +63,47 @@ Public Class RemoteTests
                    listed.AddRange(f.cboServer.Items.Cast(Of Object))
                    listed.AddRange(f.cboDatabase.Items.Cast(Of Object))
                    Click(f, "btnTest_Click")            ' master has no Verification table
-                   f.cboDatabase.SelectedItem = DbName
+                   f.cboDatabase.SelectedItem = db
                    Click(f, "btnTest_Click")
                    Click(f, "OK_Click")
                    saved = Forms.frmMain.SQLConnectionString
                End Sub)
+        Dim ports = Environment.GetEnvironmentVariable("SQLSERVER_PORTS")
+        Environment.SetEnvironmentVariable("SQLSERVER_PORTS", Nothing)
         RunSta(Sub()
                    CallPrivate(Forms.frmMain, "Form1_Load", Forms.frmMain, EventArgs.Empty)
                    restored = Forms.frmMain.SQLConnectionString
                    Dim f = Shown(New frmDB)
+                   Environment.SetEnvironmentVariable("SQLSERVER_PORTS", ports)
                    restored &= "|" & f.cboServer.Text & "|" & f.cboDatabase.Text
                    f.cboServer.SelectedItem = "(none)"            ' OK with no server forgets the connection
                    Click(f, "OK_Click")
                    restored &= "|" & Forms.frmMain.SQLConnectionString & File.Exists("db.txt")
                End Sub)
         Assert.Contains(Server, listed)
-        Assert.Contains(DbName, listed)
+        Assert.Contains(db, listed)
         Assert.Equal({"Database Created", "No Connection", "No Connection", "Invalid Connection", "Valid Connection", "Valid Connection"},
                      Answered.Select(Function(a) a.Split(":"c)(0)))
-        Assert.Equal("server=" & Server & ";database=" & DbName & ";uid=sa;pwd=Secret1", saved)
-        Assert.Equal(saved & "|" & Server & "|" & DbName & "|False", restored)
+        Assert.Equal("Data Source=" & Server & ";Initial Catalog=" & db & ";User ID=sa;Password=Secret1", saved)
+        Assert.Equal(saved & "|" & Server & "|" & db & "|False", restored)
+    End Sub
+
+    ' A script statement that fails is reported, and Create can be pressed again.
+    <Fact>
+    Public Sub FailingScriptIsReported()
+        Dim script = Path.Combine(DataDir, "Create Database.sql"), good = File.ReadAllText(script)
+        Dim again As Boolean
+        File.WriteAllText(script, "NOT A STATEMENT#")
+        Try
+            RunSta(Sub()
+                       CreateDb(DbName)
+                       again = Forms.frmCreateDB.btnCreate.Enabled
+                   End Sub)
+        Finally
+            File.WriteAllText(script, good)
+        End Try
+        Assert.Equal({"No Connection: OK"}, Answered)
+        Assert.True(again)
     End Sub
 
     ' A remote database saved as the connection, and a remote user on it, logged in as the program starts.
@@ -150,6 +174,27 @@ Public Class RemoteTests
         Assert.Equal("Remote", location)
         Assert.Equal(2, found)
         Assert.Equal(ImageWidth(1) & " " & ImageWidth(3) & " 2", widths)
+    End Sub
+
+    ' Two checks of one transaction whose front images have the same length are still two images.
+    <Fact>
+    Public Sub ChecksWithFrontImagesOfOneLengthStayApart()
+        ARP_Viewer.My.MySettings.Default.LbxCompanyCode = "ACME"
+        Dim detail As String = Nothing
+        RunSta(Sub()
+                   Dim main = RemoteUserLogsIn()
+                   RegisterZip(main, "lockbox", MakeCd("lockbox", 42, "ACME",
+                       New TestDoc With {.Trans = "T1", .DocType = "Check", .Fields = New Dictionary(Of String, String) From {{"Check Amount", "10.00"}}},
+                       New TestDoc With {.Trans = "T1", .DocType = "Check", .Sequence = 2, .Fields = New Dictionary(Of String, String) From {{"Check Amount", "20.00"}}}))
+                   Using c As New SqlConnection(main.SQLConnectionString), cmd As New SqlCommand("UPDATE Item SET front_file = (SELECT front_file FROM Item WHERE id = (SELECT MIN(id) FROM Item))", c)
+                       c.Open()
+                       cmd.ExecuteNonQuery()
+                   End Using
+                   main.txtLbxLowAmount.Text = "10" : Click(main, "btnLbxSearch_Click")
+                   CallPrivate(main, "LbxDisplaySelectedItem", 0)
+                   detail = String.Join(",", main.dgvLbxDetail.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells(1).Value))
+               End Sub)
+        Assert.Equal("1,2", detail)
     End Sub
 
     <Fact>

@@ -6,6 +6,8 @@ Imports ARP_Viewer
 ' (My.Forms is kept per thread), answering each MessageBox that the code shows on the way.
 Module TestSupport
     Public Answered As New List(Of String)
+    ' The text of each MessageBox answered, in the same order.
+    Public Said As New List(Of String)
     ' The button (its text without "&") that the next MessageBoxes are answered with; Nothing
     ' takes the box's default button.
     Public AnswerWith As String
@@ -50,6 +52,7 @@ Module TestSupport
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If f.GetType().Name = "MessageBoxForm" Then
                 Answered.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                Said.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                 Dim choice = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = AnswerWith)
                 If choice Is Nothing Then choice = CType(f.AcceptButton, Button)
                 choice.PerformClick()
@@ -80,6 +83,11 @@ Module TestSupport
         If Directory.Exists(Path.Combine(DataDir, "Extract")) Then Directory.Delete(Path.Combine(DataDir, "Extract"), True)
     End Sub
 
+    ' The rows a query gives in a local database file, each as "column 0/column 1", sorted.
+    Public Function Rows(db As String, sql As String) As String
+        Return String.Join(",", New clsDBconn().SQL_CE_Data_Reader(sql, "DataSource=" & DataDir & "\" & db).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r(0) & "/" & r(1)).OrderBy(Function(x) x))
+    End Function
+
     ' Shows frmMain as the program does and answers its login dialog; returns once frmMain_Shown
     ' has finished (the status bar names the user). Runs on the test's STA thread.
     Public Function Login(user As String, password As String) As ARP_Viewer.frmMain
@@ -102,6 +110,24 @@ Module TestSupport
         Loop
         fill.Dispose()
         Return main
+    End Function
+
+    ' Answers the next file dialog (Mono's OpenFileDialog is a form of its own) with file, as typed
+    ' into its file name box and opened.
+    Public Sub PickFile(file As String)
+        Dim pick As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler pick.Tick, Sub()
+                                  Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "DialogForm" AndAlso f.Visible)
+                                  If dlg Is Nothing Then Return
+                                  pick.Dispose()
+                                  AllControls(dlg).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                  CType(dlg.AcceptButton, Button).PerformClick()
+                              End Sub
+        pick.Start()
+    End Sub
+
+    Private Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
     Public Sub Click(form As Object, handler As String)
