@@ -234,13 +234,14 @@ Public Class LocalDemoTests
         RunSta(Sub()
                    Dim main = LoginAt("Local")
                    For Each kind In {"lockbox", "arp"}
+                       Dim register = If(kind = "lockbox", "btnRegisterLockboxFile_Click", "btnRegisterARPFile_Click")
                        PickFile(MakeCd(kind, 15, "ACME", Doc("T1", "Check", "01/10/2024", "Check Amount", "10.00"),
                                        New TestDoc With {.Trans = "T2", .DocType = "Check", .Sequence = "x"}))
-                       Click(main, If(kind = "lockbox", "btnRegisterLockboxFile_Click", "btnRegisterARPFile_Click"))
+                       Click(main, register)
                        reported.Add(Said.Last())
                        enabled.Add(If(kind = "lockbox", main.btnLbxSearch.Enabled And main.btnLbxAdvSearch.Enabled, main.btnARPSearch.Enabled And main.btnARPAdvSearch.Enabled))
                        PickFile(MakeCd(kind, 15, "ACME", Doc("T3", "Check", "01/10/2024", "Check Amount", "20.00")))
-                       Click(main, If(kind = "lockbox", "btnRegisterLockboxFile_Click", "btnRegisterARPFile_Click"))
+                       Click(main, register)
                    Next
                End Sub)
         Assert.All(reported, Sub(r) Assert.Contains("An exception occurred", r))
