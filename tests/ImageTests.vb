@@ -2,7 +2,8 @@ Imports System.Data.SqlServerCe
 Imports System.Drawing
 Imports ARP_Viewer
 
-' Issue 7: showing an item and the image tools of frmMain (frmMain.5.vb, 6, 8, 3). Each image of a
+' Issue 7: showing an item and the image tools of frmMain (frmMain.StartAndToolbars.vb,
+' LockboxRegisterAndImages, LockboxItems, ArpDisplayAndRegister). Each image of a
 ' test CD is 300 + n pixels wide (CdMaker.ImageWidth), so a viewer's FileWith tells which it shows.
 Public Class ImageTests
     Private Shared Function Fields(amount As String) As Dictionary(Of String, String)
