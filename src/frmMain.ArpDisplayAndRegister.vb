@@ -166,16 +166,15 @@ Partial Public Class frmMain
                 If FrontBack = 0 Then
                     enc.EncryptOrDecryptFile(CDDrive & CheckData.FrontImage, "check.tif", enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt)
                     imgARP2.LoadImage("check.tif")
-                    imgARP2.MouseTrackMode = CType(1, Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType)
+                    imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.PAN
                 Else
                     enc.EncryptOrDecryptFile(CDDrive & CheckData.RearImage, "check.tif", enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt)
                     imgARP2.LoadImage("check.tif")
-                    imgARP2.MouseTrackMode = CType(1, Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType)
+                    imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.PAN
                 End If
             Else
                 Dim CheckData As ImageBytes = CType(CheckCol.Item(imageIndex), ImageBytes)
 
-                Dim enc As New clsEncrypt()
                 imgARP2.LoadImage("")
                 imgLBX2.LoadImage("")
                 imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.None
@@ -188,13 +187,13 @@ Partial Public Class frmMain
                     fs.Write(CheckData.FrontImage, 0, CheckData.FrontImage.Length)
                     fs.Close()
                     imgARP2.LoadImage("check.tif")
-                    imgARP2.MouseTrackMode = CType(1, Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType)
+                    imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.PAN
                 Else
                     Dim fs As FileStream = New FileStream("check.tif", FileMode.Create)
                     fs.Write(CheckData.RearImage, 0, CheckData.RearImage.Length)
                     fs.Close()
                     imgARP2.LoadImage("check.tif")
-                    imgARP2.MouseTrackMode = CType(1, Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType)
+                    imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.PAN
                 End If
             End If
 
@@ -209,9 +208,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnARPAddUsers_Click(sender As Object, e As EventArgs) Handles btnARPAddUsers.Click
-        Dim strTemp As String = SQLLocation
+        Dim CurrentLocation As String = SQLLocation
         frmAdmin.ShowDialog()
-        If SQLLocation <> strTemp Then
+        If SQLLocation <> CurrentLocation Then
             dgvLbxItems.Rows.Clear()
             dgvARPItems.Rows.Clear()
             LoadARPGrid()
@@ -219,9 +218,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub btnARPChangeSettings_Click(sender As Object, e As EventArgs) Handles btnARPChangeSettings.Click
-        Dim strTemp As String = SQLLocation
+        Dim CurrentLocation As String = SQLLocation
         frmAdmin.ShowDialog()
-        If SQLLocation <> strTemp Then
+        If SQLLocation <> CurrentLocation Then
             dgvLbxItems.Rows.Clear()
             dgvARPItems.Rows.Clear()
             LoadARPGrid()
@@ -356,12 +355,12 @@ Partial Public Class frmMain
                 Dim ID As Integer
                 Select Case strLocation
                     Case "Local"
-                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(4).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(5).InnerXml.Replace("'", "''") & "'," & CD & ")"
+                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("'", "''") & "'," & SqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(4).InnerXml.Replace("'", "''") & "','" & MyNode.ChildNodes(5).InnerXml.Replace("'", "''") & "'," & CD & ")"
                         ID = DBConn.SQL_CE_Execute_Scalar(Sqlstring, sqlConnection1)
                     Case "Demo"
                         Dim FrontMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(4).InnerXml, enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
                         Dim RearMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(5).InnerXml, enc.CreateKey("<ENCRYPTION_KEY>"), enc.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
+                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & SqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
                         Dim cmd As New SqlCeCommand(Sqlstring, sqlConnection1)
                         cmd.Parameters.AddWithValue("@front", FrontMS)
                         cmd.Parameters.AddWithValue("@rear", RearMS)
@@ -371,7 +370,7 @@ Partial Public Class frmMain
                     Case Else
                         Dim FrontMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(4).InnerXml, key, vector, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
                         Dim RearMS() As Byte = enc.EncryptOrDecryptStream(CDDrive & MyNode.ChildNodes(5).InnerXml, key, vector, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & ToSqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
+                        Sqlstring = "INSERT INTO ARP_Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & TransID & "','" & MyNode.ChildNodes(1).InnerXml.Replace("Stub", "Coupon").Replace("'", "''") & "'," & SqlNumber(MyNode.ChildNodes(2).InnerXml) & ",'" & MyNode.ChildNodes(3).InnerXml.Replace("'", "''") & "',@front,@rear," & CD & ")"
                         Dim cmd As New SqlCommand(Sqlstring, sqlConnection2005)
                         cmd.Parameters.AddWithValue("@front", FrontMS)
                         cmd.Parameters.AddWithValue("@rear", RearMS)
@@ -381,9 +380,9 @@ Partial Public Class frmMain
                         ID = CInt(cmd.ExecuteScalar())
                 End Select
                 Dim NodeListDetail As XmlNodeList = MyNode.SelectNodes("CheckData/Field")
-                Dim DateProcessed As String = MyNode.ChildNodes(1).InnerXml
+                Dim DocTypeName As String = MyNode.ChildNodes(1).InnerXml
                 Dim DocType As Integer = 0
-                Select Case DateProcessed
+                Select Case DocTypeName
                     Case "Deposit"
                         DocType = 0
                     Case "Check"
@@ -394,7 +393,7 @@ Partial Public Class frmMain
                 Dim CheckData As XmlNode
                 For Each CheckData In NodeListDetail
                     If IsNumeric(CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) And CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Length < 16 Then
-                        Sqlstring = "INSERT INTO ARP_Data (trans_id,field_name,field_value,doc_id,doc_type,number_value) VALUES ('" & TransID & "','" & CheckData.ChildNodes(0).InnerXml.Replace("'", "''") & "','" & CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Replace("'", "''") & "'," & ID & "," & DocType & "," & ToSqlNumber(CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & ")"
+                        Sqlstring = "INSERT INTO ARP_Data (trans_id,field_name,field_value,doc_id,doc_type,number_value) VALUES ('" & TransID & "','" & CheckData.ChildNodes(0).InnerXml.Replace("'", "''") & "','" & CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Replace("'", "''") & "'," & ID & "," & DocType & "," & SqlNumber(CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & ")"
                     Else
                         Sqlstring = "INSERT INTO ARP_Data (trans_id,field_name,field_value,doc_id,doc_type,number_value) VALUES ('" & TransID & "','" & CheckData.ChildNodes(0).InnerXml.Replace("'", "''") & "','" & CheckData.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Replace("'", "''") & "'," & ID & "," & DocType & ",0)"
                     End If
@@ -427,10 +426,6 @@ Partial Public Class frmMain
         LoadARPGrid()
         GetDDAFromDB()
     End Sub
-
-    Private Shared Function ToSqlNumber(value As String) As String
-        Return SqlNumber(value)
-    End Function
 
     Private Sub btnRegisterARPCD_Click(sender As Object, e As EventArgs) Handles btnRegisterARPCD.Click
         Try

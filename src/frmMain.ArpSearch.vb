@@ -1,5 +1,4 @@
 Imports Viscomsoft.Net.ImageViewer
-Imports DoubleBuffer.FixGrid
 Imports System.Text
 Imports System.Data.SqlServerCe
 Imports System.Data.Common
@@ -234,7 +233,7 @@ Partial Public Class frmMain
     Private Sub LoadARPSearchItems(ByVal sql As String)
         My.Application.DoEvents()
 
-        Dim CD As clsDBconn = New clsDBconn
+        Dim DBConn As clsDBconn = New clsDBconn
 
         ' Both viewers are emptied and the splitters moved to the far edge, so no image from the
         ' previous result stays on screen while the new list loads.
@@ -244,8 +243,8 @@ Partial Public Class frmMain
         imgARP2.LoadImage("")
         SplitContainer6.SplitterDistance = SplitContainer6.Width
         SplitContainer2.SplitterDistance = SplitContainer2.Width
-        imgARP2.MouseTrackMode = 0
-        imgLBX2.MouseTrackMode = 0
+        imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.None
+        imgLBX2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.None
 
         ' Index 1 limits results to doc_type 2 and index 2 to doc_type 1. Index 3 keeps doc_type
         ' below 2 and rewrites every "Check Amount" in the query as "Deposit Amount". The WHERE
@@ -266,17 +265,17 @@ Partial Public Class frmMain
         If SQLLocation = "Local" Then
             Con = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=<password>;SSCE:Max Database Size=4091"
 
-            ds = CD.SQL_CE_Data_Reader(sql, Con)
+            ds = DBConn.SQL_CE_Data_Reader(sql, Con)
         ElseIf SQLLocation = "Demo" Then
             Con = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=<password>;SSCE:Max Database Size=4091"
 
-            ds = CD.SQL_CE_Data_Reader(sql, Con)
+            ds = DBConn.SQL_CE_Data_Reader(sql, Con)
         Else
             Con = SQLConnectionString
             ' Turns a REAL conversion in the query text into MONEY before it is sent to the
             ' server; the values searched for are left as typed.
             sql = sql.Replace("CONVERT(REAL,", "CONVERT(MONEY,")
-            ds = CD.SQL_Data_Reader(sql, Con)
+            ds = DBConn.SQL_Data_Reader(sql, Con)
         End If
 
         ' A result with no tables is reported the same way as one with no rows.
@@ -345,7 +344,7 @@ Partial Public Class frmMain
                         DA.Fill(ItemDS)
                     Else
                         Con = SQLConnectionString
-                        ItemDS = CD.SQL_Data_Reader(ItemSQL, Con)
+                        ItemDS = DBConn.SQL_Data_Reader(ItemSQL, Con)
                     End If
 
                     ItemDR = ItemDS.CreateDataReader
@@ -405,9 +404,8 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub LoadARPGrid()
         Me.dgvARPSearch.Rows.Clear()
-        Dim HasrRows As Boolean = False
-        Dim rows As Integer = 0
-        Dim CD As clsDBconn = New clsDBconn
+        Dim HasRows As Boolean = False
+        Dim DBConn As clsDBconn = New clsDBconn
         Dim ds As DataSet
         Dim Con As String
 
@@ -416,14 +414,14 @@ Partial Public Class frmMain
         If SQLLocation = "Local" Then
             Con = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=<password>;SSCE:Max Database Size=4091"
 
-            ds = CD.SQL_CE_Data_Reader(sql, Con)
+            ds = DBConn.SQL_CE_Data_Reader(sql, Con)
         ElseIf SQLLocation = "Demo" Then
             Con = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=<password>;SSCE:Max Database Size=4091"
 
-            ds = CD.SQL_CE_Data_Reader(sql, Con)
+            ds = DBConn.SQL_CE_Data_Reader(sql, Con)
         Else
             Con = SQLConnectionString
-            ds = CD.SQL_Data_Reader(sql, Con)
+            ds = DBConn.SQL_Data_Reader(sql, Con)
         End If
 
         Dim DR As DataTableReader = ds.CreateDataReader
@@ -447,13 +445,12 @@ Partial Public Class frmMain
             NewCol.Name = DR.GetString(0)
             Me.dgvARPItems.Columns.Add(NewCol)
 
-            rows += 1
-            HasrRows = True
+            HasRows = True
         End While
         DR.Close()
 
         ' A starting search row is added only when at least one field name exists.
-        If HasrRows Then
+        If HasRows Then
             Me.dgvARPSearch.Rows.Add()
         End If
     End Sub

@@ -9,10 +9,6 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Private Variables"
-
-#End Region
-
 #Region "LockBox Procedures"
 
 #Region "Lockbox Controls"
@@ -64,9 +60,9 @@ Partial Public Class frmMain
             Dim ConnectString As String
             Dim SQLString As String
             Dim ds As DataSet
-            Dim SwitchCheck As Boolean
-            Dim SwitchCoupon As Boolean
-            Dim P As Integer
+            Dim HasChecks As Boolean
+            Dim HasCoupons As Boolean
+            Dim LastDocID As Integer
 
             ' Lets frmLoading paint before the database work blocks the UI thread.
             Application.DoEvents()
@@ -75,8 +71,8 @@ Partial Public Class frmMain
             CouponCol = New Collection
 
 
-            SwitchCheck = False
-            SwitchCoupon = False
+            HasChecks = False
+            HasCoupons = False
             Dim AllImageItems As ImageFiles
             Dim AllImageBytes As ImageBytes
             ' Rows come back sorted by doc_type, then doc_id, so all rows for one document sit
@@ -84,9 +80,9 @@ Partial Public Class frmMain
             ' detail row only when a value changes from the previous row. Single quotes in the
             ' transaction id are doubled so the id stays inside the SQL literal.
             SQLString = "SELECT Item.front_file,Item.rear_file,Item.doc_type,Data.field_name, Data.field_value, Data.doc_id FROM Data INNER JOIN Item ON Data.doc_id = Item.id WHERE Data.trans_id = '" & Convert.ToString(dgvLbxItems.Rows.Item(Row).Cells(0).Value).Replace("'", "''") & "' " & "ORDER BY Item.doc_type,doc_id"
-            P = 0
+            LastDocID = 0
             dgvLbxDetail.Rows.Clear()
-            Dim i2 As Integer = -1
+            Dim DetailRow As Integer = -1
             Dim I_Check As Integer = 0
             Dim I_Coupon As Integer = 0
             ' Reset so that the Demo and server paths pass an empty location to the image display
@@ -97,11 +93,11 @@ Partial Public Class frmMain
                 ConnectString = "DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=<database-password>;SSCE:Max Database Size=4091"
                 ds = DBConn.SQL_CE_Data_Reader(SQLString, ConnectString)
                 Dim DrCopy As DataTableReader = ds.CreateDataReader
-                Dim FrontImageX As String = ""
+                Dim LastFrontImage As String = ""
                 Application.DoEvents()
                 While DrCopy.Read()
                     'collect the image data
-                    If FrontImageX <> DrCopy.GetString(0) Then
+                    If LastFrontImage <> DrCopy.GetString(0) Then
 
                         AllImageItems = New ImageFiles
                         AllImageItems.FrontImage = DrCopy.GetString(0)
@@ -109,30 +105,30 @@ Partial Public Class frmMain
                         If DrCopy.GetString(2) = "Check" Then
                             CheckCol.Add(AllImageItems)
                             I_Check = I_Check + 1
-                            SwitchCheck = True
+                            HasChecks = True
                         Else
                             CouponCol.Add(AllImageItems)
-                            SwitchCoupon = True
+                            HasCoupons = True
                             I_Coupon = I_Coupon + 1
                         End If
 
-                        FrontImageX = DrCopy.GetString(0)
+                        LastFrontImage = DrCopy.GetString(0)
                     End If
 
-                    If P <> DrCopy.GetInt64(5) Then
-                        i2 = i2 + 1
+                    If LastDocID <> DrCopy.GetInt64(5) Then
+                        DetailRow = DetailRow + 1
                         dgvLbxDetail.Rows.Add()
-                        P = DrCopy.GetInt64(5)
+                        LastDocID = DrCopy.GetInt64(5)
                         If DrCopy.GetString(2) = "Check" Then
                             ' Cells(1) holds the document's 1-based position in CheckCol or
                             ' CouponCol. The counter was already incremented, so the second check
                             ' gets 2. Double-clicking the row passes this value back to
                             ' ShowLbxCheckImages or ShowLbxCouponImages.
-                            dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Check
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(1).Value = I_Check
                         Else
-                            dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Coupon
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(1).Value = I_Coupon
                         End If
-                        dgvLbxDetail.Rows.Item(i2).Cells(0).Value = DrCopy.GetString(2).Trim
+                        dgvLbxDetail.Rows.Item(DetailRow).Cells(0).Value = DrCopy.GetString(2).Trim
                     End If
 
                     If InStr(DrCopy.GetString(3), "Amount") <> 0 Then
@@ -140,9 +136,9 @@ Partial Public Class frmMain
                         ' column of dgvLbxDetail. Otherwise the exception ends the whole display
                         ' silently. Names containing "Amount" are shown as currency in the current
                         ' culture, e.g. "1234.5" becomes "$1,234.50" under en-US.
-                        dgvLbxDetail.Rows.Item(i2).Cells(DrCopy.GetString(3)).Value = Convert.ToDecimal(DrCopy.GetString(4)).ToString("C2")
+                        dgvLbxDetail.Rows.Item(DetailRow).Cells(DrCopy.GetString(3)).Value = Convert.ToDecimal(DrCopy.GetString(4)).ToString("C2")
                     Else
-                        dgvLbxDetail.Rows.Item(i2).Cells(DrCopy.GetString(3)).Value = DrCopy.GetString(4).Trim
+                        dgvLbxDetail.Rows.Item(DetailRow).Cells(DrCopy.GetString(3)).Value = DrCopy.GetString(4).Trim
                     End If
 
                     Application.DoEvents()
@@ -150,8 +146,6 @@ Partial Public Class frmMain
                 DrCopy.Close()
                 Dim strFolderLoc As String = My.Utils.GetDataDirectory() & "\Extract\Files"
                 If Directory.Exists(strFolderLoc) Then
-
-                    Dim fileNames As String = My.Utils.GetDataDirectory() & "\Extract\Files"
                     ' Archives carry the CD number between dots, e.g. CD 12 matches "*.12.*.zip".
                     ' Only the first match is used.
                     Dim files() As String = Directory.GetFiles(My.Utils.GetDataDirectory() & "\Extract\Files", "*." & dgvLbxItems.Rows.Item(Row).Cells(1).Value & ".*.zip")
@@ -179,19 +173,19 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
 
-                Dim key As New clsEncrypt
-                Dim XMLTest As New Xml.XmlDocument
+                Dim enc As New clsEncrypt
+                Dim xmlDoc As New Xml.XmlDocument
                 ' lockbox.xml is stored encrypted and is decrypted into memory before it is
                 ' parsed.
-                Dim msFile As System.IO.MemoryStream = New IO.MemoryStream(key.EncryptOrDecryptStream(CDDrive & "lockbox.xml", key.CreateKey("ENCRYPTION_KEY"), key.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
-                Dim xr2 As New StreamReader(msFile)
-                XMLTest.LoadXml(xr2.ReadToEnd)
-                xr2.Close()
+                Dim msFile As System.IO.MemoryStream = New IO.MemoryStream(enc.EncryptOrDecryptStream(CDDrive & "lockbox.xml", enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+                Dim sr As New StreamReader(msFile)
+                xmlDoc.LoadXml(sr.ReadToEnd)
+                sr.Close()
                 msFile.Close()
                 Dim CheckCD As Integer
                 ' Assigning InnerXml to an Integer converts the text. A non-numeric CD value
                 ' throws, and the outer Catch ends the display.
-                CheckCD = XMLTest.GetElementsByTagName("CD").Item(0).InnerXml
+                CheckCD = xmlDoc.GetElementsByTagName("CD").Item(0).InnerXml
                 Dim Proceed As Boolean = True
                 CurrentCD = CheckCD
 
@@ -203,12 +197,12 @@ Partial Public Class frmMain
                         Proceed = False
                     End If
                     Application.DoEvents()
-                    msFile = New IO.MemoryStream(key.EncryptOrDecryptStream(CDDrive & "lockbox.xml", key.CreateKey("ENCRYPTION_KEY"), key.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
-                    xr2 = New StreamReader(msFile)
-                    XMLTest.LoadXml(xr2.ReadToEnd)
-                    CheckCD = XMLTest.GetElementsByTagName("CD").Item(0).InnerXml
+                    msFile = New IO.MemoryStream(enc.EncryptOrDecryptStream(CDDrive & "lockbox.xml", enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+                    sr = New StreamReader(msFile)
+                    xmlDoc.LoadXml(sr.ReadToEnd)
+                    CheckCD = xmlDoc.GetElementsByTagName("CD").Item(0).InnerXml
                     CurrentCD = CheckCD
-                    xr2.Close()
+                    sr.Close()
                     msFile.Close()
 
                 End While
@@ -231,7 +225,7 @@ Partial Public Class frmMain
 
                         ' Images are stored in the database here, so an image entry and its detail row
                         ' are both started when doc_id changes.
-                        If P <> dr.GetInt64(5) Then
+                        If LastDocID <> dr.GetInt64(5) Then
                             AllImageBytes = New ImageBytes
                             AllImageBytes.FrontImage = dr.GetSqlBinary(0)
                             AllImageBytes.RearImage = dr.GetSqlBinary(1)
@@ -239,28 +233,28 @@ Partial Public Class frmMain
                             If dr.GetString(2) = "Check" Then
                                 CheckCol.Add(AllImageBytes)
                                 I_Check = I_Check + 1
-                                SwitchCheck = True
+                                HasChecks = True
                             Else
                                 CouponCol.Add(AllImageBytes)
-                                SwitchCoupon = True
+                                HasCoupons = True
                                 I_Coupon = I_Coupon + 1
                             End If
 
-                            i2 = i2 + 1
+                            DetailRow = DetailRow + 1
                             dgvLbxDetail.Rows.Add()
-                            P = dr.GetInt64(5)
+                            LastDocID = dr.GetInt64(5)
                             If dr.GetString(2) = "Check" Then
-                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Check
+                                dgvLbxDetail.Rows.Item(DetailRow).Cells(1).Value = I_Check
                             Else
-                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Coupon
+                                dgvLbxDetail.Rows.Item(DetailRow).Cells(1).Value = I_Coupon
                             End If
-                            dgvLbxDetail.Rows.Item(i2).Cells(0).Value = dr.GetString(2).Trim
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(0).Value = dr.GetString(2).Trim
                         End If
 
                         If InStr(dr.GetString(3), "Amount") <> 0 Then
-                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
                         Else
-                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
                         End If
                     End While
 
@@ -281,39 +275,39 @@ Partial Public Class frmMain
                     Application.DoEvents()
 
                     While dr.Read
-                        ' A new image entry starts when doc_id changes, as in the Demo branch; P is
+                        ' A new image entry starts when doc_id changes, as in the Demo branch; LastDocID is
                         ' moved on below, where the detail row is started.
-                        If P <> dr.GetInt64(5) Then
+                        If LastDocID <> dr.GetInt64(5) Then
                             AllImageBytes = New ImageBytes
                             AllImageBytes.FrontImage = dr.GetSqlBinary(0)
                             AllImageBytes.RearImage = dr.GetSqlBinary(1)
                             If dr.GetString(2) = "Check" Then
                                 CheckCol.Add(AllImageBytes)
                                 I_Check = I_Check + 1
-                                SwitchCheck = True
+                                HasChecks = True
                             Else
                                 CouponCol.Add(AllImageBytes)
-                                SwitchCoupon = True
+                                HasCoupons = True
                                 I_Coupon = I_Coupon + 1
                             End If
                         End If
 
-                        If P <> dr.GetInt64(5) Then 'Item.ID
-                            i2 = i2 + 1
+                        If LastDocID <> dr.GetInt64(5) Then 'Item.ID
+                            DetailRow = DetailRow + 1
                             dgvLbxDetail.Rows.Add()
-                            P = dr.GetInt64(5)
+                            LastDocID = dr.GetInt64(5)
                             If dr.GetString(2) = "Check" Then
-                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Check
+                                dgvLbxDetail.Rows.Item(DetailRow).Cells(1).Value = I_Check
                             Else
-                                dgvLbxDetail.Rows.Item(i2).Cells(1).Value = I_Coupon
+                                dgvLbxDetail.Rows.Item(DetailRow).Cells(1).Value = I_Coupon
                             End If
-                            dgvLbxDetail.Rows.Item(i2).Cells(0).Value = dr.GetString(2).Trim
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(0).Value = dr.GetString(2).Trim
                         End If
 
                         If InStr(dr.GetString(3), "Amount") <> 0 Then
-                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(dr.GetString(3)).Value = Convert.ToDecimal(dr.GetString(4)).ToString("C2")
                         Else
-                            dgvLbxDetail.Rows.Item(i2).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
+                            dgvLbxDetail.Rows.Item(DetailRow).Cells(dr.GetString(3)).Value = dr.GetString(4).Trim
                         End If
                         Application.DoEvents()
 
@@ -336,9 +330,9 @@ Partial Public Class frmMain
             CouponIndex = 1
             ShowLbxCheckImages(1, 0, CDDrive)
 
-            If SwitchCoupon = True Then
+            If HasCoupons = True Then
 
-                If SwitchCheck = False Then
+                If HasChecks = False Then
                     ' With no checks, a splitter distance of 0 gives the whole width to the coupon
                     ' panel.
                     SplitContainer6.SplitterDistance = 0
@@ -412,7 +406,7 @@ Partial Public Class frmMain
         Dim DBConn As New clsDBconn
         Dim ConnectString As String = ""
         Dim SQLString As String
-        Dim i2 As Integer = -1
+        Dim DetailRow As Integer = -1
         Dim cn As SqlCeConnection
 
         If SQLLocation = "Local" Then
@@ -451,7 +445,7 @@ Partial Public Class frmMain
         End If
 
         Dim DrData As DataTableReader = ds.CreateDataReader
-        Dim P As Integer = 0
+        Dim LastDocID As Integer = 0
         dgvLbxDetail.Rows.Clear()
 
         While DrData.Read
@@ -459,19 +453,19 @@ Partial Public Class frmMain
 
             'Detail data
 
-            If P <> DrData.GetInt64(2) Then 'Item.ID
+            If LastDocID <> DrData.GetInt64(2) Then 'Item.ID
 
-                i2 = i2 + 1
+                DetailRow = DetailRow + 1
                 dgvLbxDetail.Rows.Add()
-                P = DrData.GetInt64(2)
+                LastDocID = DrData.GetInt64(2)
                 ' Only the document type is written to Cells(0) here. Cells(1) is left unset.
-                dgvLbxDetail.Rows.Item(i2).Cells(0).Value = DrData.GetString(3)
+                dgvLbxDetail.Rows.Item(DetailRow).Cells(0).Value = DrData.GetString(3)
             End If
 
             If InStr(DrData.GetString(0), "Amount") <> 0 Then
-                dgvLbxDetail.Rows.Item(i2).Cells(DrData.GetString(0)).Value = Convert.ToDecimal(DrData.GetString(1)).ToString("C2")
+                dgvLbxDetail.Rows.Item(DetailRow).Cells(DrData.GetString(0)).Value = Convert.ToDecimal(DrData.GetString(1)).ToString("C2")
             Else
-                dgvLbxDetail.Rows.Item(i2).Cells(DrData.GetString(0)).Value = DrData.GetString(1)
+                dgvLbxDetail.Rows.Item(DetailRow).Cells(DrData.GetString(0)).Value = DrData.GetString(1)
             End If
 
         End While
@@ -489,7 +483,7 @@ Partial Public Class frmMain
         Dim DBConn As New clsDBconn
         Dim connectstring As String
         Dim SQLString As String
-        Dim blnRecordsists As Boolean
+        Dim blnRecordsExist As Boolean
         ' Single quotes in UserName are doubled so the name stays inside the SQL literal.
         SQLString = "SELECT lockboxes FROM User_Lockbox WHERE user_id = '" & Replace(UserName, "'", "''") & "' ORDER BY id"
 
@@ -512,14 +506,14 @@ Partial Public Class frmMain
         cboLbxAccounts.Items.Clear()
         cboLbxAccounts.Items.Add("All Available Lockboxes")
         While DrLbx.Read
-                blnRecordsists = True
+                blnRecordsExist = True
                 cboLbxAccounts.Items.Add(DrLbx.GetString(0))
         End While
         DrLbx.Close()
 
         ' With no lockboxes assigned to the user, the list falls back to every distinct Lockbox
         ' Number found in Data.
-        If blnRecordsists = False Then
+        If blnRecordsExist = False Then
             SQLString = "SELECT DISTINCT (field_value) FROM Data WHERE field_name = 'Lockbox Number'"
 
             If SQLLocation = "Local" Then
@@ -539,7 +533,7 @@ Partial Public Class frmMain
             cboLbxAccounts.Items.Clear()
             cboLbxAccounts.Items.Add("All Available Lockboxes")
             While DrLbx.Read
-                blnRecordsists = True
+                blnRecordsExist = True
                 cboLbxAccounts.Items.Add(DrLbx.GetString(0))
             End While
             DrLbx.Close()
@@ -549,7 +543,7 @@ Partial Public Class frmMain
         ' both queries return nothing.
         cboLbxAccounts.SelectedIndex = 0
         ' True when either query returned at least one lockbox.
-        Return blnRecordsists
+        Return blnRecordsExist
     End Function
 
     ''' <summary>
@@ -558,7 +552,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Function GetDDAFromDB() As Boolean
         Dim DBConn As New clsDBconn
-        Dim blnRecordsists As Boolean
+        Dim blnRecordsExist As Boolean
         Dim ds As DataSet
 
         cboARPAccounts.Items.Clear()
@@ -574,15 +568,15 @@ Partial Public Class frmMain
             End If
             Dim DrDDA As DataTableReader = ds.CreateDataReader
             While DrDDA.Read
-                blnRecordsists = True
+                blnRecordsExist = True
                 cboARPAccounts.Items.Add(DrDDA.GetString(0))
             End While
             DrDDA.Close()
-            If blnRecordsists Then Exit For
+            If blnRecordsExist Then Exit For
         Next
 
         cboARPAccounts.SelectedIndex = 0
-        Return blnRecordsists
+        Return blnRecordsExist
     End Function
 
     Private Sub dgvLbxDetail_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvLbxDetail.CellDoubleClick

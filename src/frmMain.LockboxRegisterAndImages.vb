@@ -66,9 +66,9 @@ Partial Public Class frmMain
                 Exit Sub
             End If
         End If
-        Dim DES As New clsEncrypt
+        Dim enc As New clsEncrypt
         Dim xmlDoc As New XmlDocument
-        Dim oStream As MemoryStream = New MemoryStream(DES.EncryptOrDecryptStream(CDDrive & "lockbox.xml", DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
+        Dim oStream As MemoryStream = New MemoryStream(enc.EncryptOrDecryptStream(CDDrive & "lockbox.xml", enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
         Dim sr As StreamReader = New StreamReader(oStream)
         xmlDoc.LoadXml(sr.ReadToEnd)
         sr.Close()
@@ -101,25 +101,25 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        Dim SQL As New clsDBconn
-        Dim Key As Byte() = DES.CreateKey("ENCRYPTION_KEY")
-        Dim IV As Byte() = DES.CreateIV("ENCRYPTION_IV")
+        Dim DBConn As New clsDBconn
+        Dim Key As Byte() = enc.CreateKey("ENCRYPTION_KEY")
+        Dim IV As Byte() = enc.CreateIV("ENCRYPTION_IV")
 
         ' Duplicate detection is by cd_no alone. Once any Item row carries this CD number, the
         ' whole CD is refused.
-        Dim strSelect As String = "SELECT cd_no FROM Item WHERE cd_no = " & CStr(CDNumber)
+        Dim SQLString As String = "SELECT cd_no FROM Item WHERE cd_no = " & CStr(CDNumber)
 
         Dim CurrentDb As String
         Dim rstData As System.Data.DataSet
         If SQLLocation = "Local" Then
             CurrentDb = "DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=DB_PASSWORD;SSCE:Max Database Size=4091"
-            rstData = SQL.SQL_CE_Data_Reader(strSelect, CurrentDb)
+            rstData = DBConn.SQL_CE_Data_Reader(SQLString, CurrentDb)
         ElseIf SQLLocation = "Demo" Then
             CurrentDb = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=DB_PASSWORD;SSCE:Max Database Size=4091"
-            rstData = SQL.SQL_CE_Data_Reader(strSelect, CurrentDb)
+            rstData = DBConn.SQL_CE_Data_Reader(SQLString, CurrentDb)
         Else
             CurrentDb = SQLConnectionString
-            rstData = SQL.SQL_Data_Reader(strSelect, CurrentDb)
+            rstData = DBConn.SQL_Data_Reader(SQLString, CurrentDb)
         End If
         Dim DReader As System.Data.DataTableReader
         DReader = rstData.CreateDataReader
@@ -144,7 +144,6 @@ Partial Public Class frmMain
                 cn = New SqlClient.SqlConnection(SQLConnectionString)
                 cn.Open()
             End If
-            Dim strFile1 As String = ""
             Dim LastID As Long = 0
             Try
                 For Each node As Xml.XmlNode In nodes
@@ -154,14 +153,14 @@ Partial Public Class frmMain
                         ' Local stores only the image file names, and the images stay encrypted on the
                         ' CD or folder. Local viewing therefore decrypts from CDDrive again and needs
                         ' the source present. Demo and server store the decrypted bytes instead.
-                        strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "','" & SqlText(node.ChildNodes(4).InnerXml) & "','" & SqlText(node.ChildNodes(5).InnerXml) & "'," & CStr(CDNumber) & ")"
-                        LastID = SQL.SQL_CE_Execute_Scalar(strSelect, src_connection)
+                        SQLString = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "','" & SqlText(node.ChildNodes(4).InnerXml) & "','" & SqlText(node.ChildNodes(5).InnerXml) & "'," & CStr(CDNumber) & ")"
+                        LastID = DBConn.SQL_CE_Execute_Scalar(SQLString, src_connection)
                     ElseIf SQLLocation = "Demo" Then
-                        Dim Front() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                        Dim Rear() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim Front() As Byte = enc.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim Rear() As Byte = enc.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
 
-                        strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
-                        Dim cmd As New SqlCeCommand(strSelect, src_connection)
+                        SQLString = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
+                        Dim cmd As New SqlCeCommand(SQLString, src_connection)
 
                         cmd.Parameters.AddWithValue("@front", Front)
                         cmd.Parameters.AddWithValue("@rear", Rear)
@@ -173,11 +172,11 @@ Partial Public Class frmMain
                         LastID = CLng(cmd.ExecuteScalar)
                     Else
 
-                        Dim Front() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
-                        Dim Rear() As Byte = DES.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim Front() As Byte = enc.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
+                        Dim Rear() As Byte = enc.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, Key, IV, clsEncrypt.CryptoAction.ActionDecrypt).ToArray
 
-                        strSelect = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
-                        Dim cmd As New SqlCommand(strSelect, cn)
+                        SQLString = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
+                        Dim cmd As New SqlCommand(SQLString, cn)
 
                         cmd.Parameters.AddWithValue("@front", Front)
                         cmd.Parameters.AddWithValue("@rear", Rear)
@@ -200,14 +199,14 @@ Partial Public Class frmMain
                         If IsNumeric(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) And field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0").Length < 16 Then
                             ' The number goes in as SqlNumber writes it, so a value that IsNumeric
                             ' accepts in another notation, such as "(12)" or "12-", is still a number.
-                            strSelect = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & "," & SqlNumber(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & ")"
+                            SQLString = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & "," & SqlNumber(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & ")"
                         Else
-                            strSelect = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & ",0)"
+                            SQLString = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & ",0)"
                         End If
                         If SQLLocation = "Local" Or SQLLocation = "Demo" Then
-                            SQL.SQL_CE_Execute_Connection_Open(strSelect, src_connection)
+                            DBConn.SQL_CE_Execute_Connection_Open(SQLString, src_connection)
                         Else
-                            SQL.SQL_Execute_Connection_Open(strSelect, cn)
+                            DBConn.SQL_Execute_Connection_Open(SQLString, cn)
                         End If
 
                     Next
@@ -327,7 +326,7 @@ Partial Public Class frmMain
                 ' InvalidCastException, which the empty Catch swallows. VB Collection indexes
                 ' start at 1.
                 Check = CType(CheckCol(ImageIndex), ImageFiles)
-                Dim DES As New clsEncrypt
+                Dim enc As New clsEncrypt
 
                 ' Both panes are cleared first, so no earlier image stays on screen if the load
                 ' below fails.
@@ -340,11 +339,11 @@ Partial Public Class frmMain
                 If My.Computer.FileSystem.FileExists("check.tif") Then My.Computer.FileSystem.DeleteFile("check.tif")
                 ' 0 selects the front image. Any other value selects the rear.
                 If FrontBack = 0 Then
-                    DES.EncryptOrDecryptFile(CDDrive & Check.FrontImage, "check.tif", DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
+                    enc.EncryptOrDecryptFile(CDDrive & Check.FrontImage, "check.tif", enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
                     imgLBX2.LoadImage("check.tif")
                     imgLBX2.MouseTrackMode = ImageViewer.MouseTrackModeType.PAN
                 Else
-                    DES.EncryptOrDecryptFile(CDDrive & Check.RearImage, "check.tif", DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
+                    enc.EncryptOrDecryptFile(CDDrive & Check.RearImage, "check.tif", enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
                     imgLBX2.LoadImage("check.tif")
                     imgLBX2.MouseTrackMode = ImageViewer.MouseTrackModeType.PAN
                 End If
@@ -372,7 +371,7 @@ Partial Public Class frmMain
                 End If
             End If
             imgLBX2.View = 9
-            CType(imgLBX2, Control).Refresh()
+            imgLBX2.Refresh()
             My.Application.DoEvents()
         Catch ex As Exception
 
@@ -382,11 +381,11 @@ Partial Public Class frmMain
     Private Sub ShowLbxCouponImages(ByVal ImageIndex As Integer, ByVal FrontBack As Integer, ByVal CDDrive As String)
         Try
             If SQLLocation = "Local" Then
-                Dim Check As ImageFiles
+                Dim Coupon As ImageFiles
                 ' CouponCol follows the same rule as CheckCol: ImageFiles when Local, ImageBytes
                 ' otherwise, and 1-based.
-                Check = CType(CouponCol(ImageIndex), ImageFiles)
-                Dim DES As New clsEncrypt
+                Coupon = CType(CouponCol(ImageIndex), ImageFiles)
+                Dim enc As New clsEncrypt
 
                 imgARP1.LoadImage("")
                 imgLBX1.LoadImage("")
@@ -396,21 +395,20 @@ Partial Public Class frmMain
                 ' together.
                 If My.Computer.FileSystem.FileExists("Coupon.tif") Then My.Computer.FileSystem.DeleteFile("Coupon.tif")
                 If FrontBack = 0 Then
-                    DES.EncryptOrDecryptFile(CDDrive & Check.FrontImage, "Coupon.tif", DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
+                    enc.EncryptOrDecryptFile(CDDrive & Coupon.FrontImage, "Coupon.tif", enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
                     imgLBX1.LoadImage("Coupon.tif")
                     imgLBX1.MouseTrackMode = ImageViewer.MouseTrackModeType.PAN
                 Else
-                    DES.EncryptOrDecryptFile(CDDrive & Check.RearImage, "Coupon.tif", DES.CreateKey("ENCRYPTION_KEY"), DES.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
+                    enc.EncryptOrDecryptFile(CDDrive & Coupon.RearImage, "Coupon.tif", enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt)
                     imgLBX1.LoadImage("Coupon.tif")
                     imgLBX1.MouseTrackMode = ImageViewer.MouseTrackModeType.PAN
                 End If
 
                 imgLBX1.View = 9
-                CType(imgLBX1, Control).Refresh()
+                imgLBX1.Refresh()
             Else
-                Dim Check As ImageBytes
-                Check = CType(CouponCol(ImageIndex), ImageBytes)
-                Dim DES As New clsEncrypt
+                Dim Coupon As ImageBytes
+                Coupon = CType(CouponCol(ImageIndex), ImageBytes)
 
                 imgARP1.LoadImage("")
                 imgLBX1.LoadImage("")
@@ -419,13 +417,13 @@ Partial Public Class frmMain
                 If My.Computer.FileSystem.FileExists("Coupon.tif") Then My.Computer.FileSystem.DeleteFile("Coupon.tif")
                 If FrontBack = 0 Then
                     Dim Writer As New FileStream("Coupon.tif", FileMode.Create)
-                    Writer.Write(Check.FrontImage, 0, Check.FrontImage.Length)
+                    Writer.Write(Coupon.FrontImage, 0, Coupon.FrontImage.Length)
                     Writer.Close()
                     imgLBX1.LoadImage("Coupon.tif")
                     imgLBX1.MouseTrackMode = ImageViewer.MouseTrackModeType.PAN
                 Else
                     Dim Writer As New FileStream("Coupon.tif", FileMode.Create)
-                    Writer.Write(Check.RearImage, 0, Check.RearImage.Length)
+                    Writer.Write(Coupon.RearImage, 0, Coupon.RearImage.Length)
                     Writer.Close()
                     imgLBX1.LoadImage("Coupon.tif")
                     imgLBX1.MouseTrackMode = ImageViewer.MouseTrackModeType.PAN
@@ -433,7 +431,7 @@ Partial Public Class frmMain
 
 
                 imgLBX1.View = 9
-                CType(imgLBX1, Control).Refresh()
+                imgLBX1.Refresh()
             End If
             My.Application.DoEvents()
         Catch ex As Exception

@@ -7,12 +7,6 @@ Imports GrapeCity.ActiveReports
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-#Region "Processing Tab"
-
-
-#End Region
-
-
 #Region "Lockbox Search Tab"
 
     Private Sub LbxAdvSearch()

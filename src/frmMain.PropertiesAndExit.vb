@@ -11,7 +11,7 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Public flag that other code can set. Nothing in this form reads it.
+    ''' Set to stop a search result that is still loading into a grid.
     ''' </summary>
     Public Property InteruptLoading As Boolean
 
@@ -159,7 +159,7 @@ Partial Public Class frmMain
     ''' Only a close started by the user asks for confirmation and stores the view settings; other
     ''' close reasons, such as Windows shutting down, skip both.
     ''' </summary>
-    Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
             Case Windows.Forms.CloseReason.UserClosing
                 Dim output As DialogResult = MessageBox.Show("Want to Exit?", "Exit Application", MessageBoxButtons.YesNo, MessageBoxIcon.Question)

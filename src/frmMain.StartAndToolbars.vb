@@ -6,10 +6,10 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     ' Handles the loading of the program
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.ShowInTaskbar = True
-        AddHandler currentDomain.UnhandledException, AddressOf MYExnHandler
-        AddHandler System.Windows.Forms.Application.ThreadException, AddressOf MYThreadHandler
+        AddHandler currentDomain.UnhandledException, AddressOf UnhandledExceptionHandler
+        AddHandler System.Windows.Forms.Application.ThreadException, AddressOf ThreadExceptionHandler
         ' LastUsedApp is stored as text and must convert to 0 (Lockbox) or 1 (ARP). An empty value
         ' starts on Lockbox.
         If My.MySettings.Default.LastUsedApp <> "" Then
@@ -47,12 +47,12 @@ Partial Public Class frmMain
         SplitContainer2.SplitterDistance = SplitContainer2.Width
     End Sub
 
-    Private Sub MYExnHandler(sender As Object, e As UnhandledExceptionEventArgs)
+    Private Sub UnhandledExceptionHandler(sender As Object, e As UnhandledExceptionEventArgs)
         Dim ex As Exception = e.ExceptionObject
         Console.WriteLine(ex.StackTrace)
     End Sub
 
-    Private Sub MYThreadHandler(sender As Object, e As Threading.ThreadExceptionEventArgs)
+    Private Sub ThreadExceptionHandler(sender As Object, e As Threading.ThreadExceptionEventArgs)
         Console.WriteLine(e.Exception.StackTrace)
     End Sub
 
@@ -150,9 +150,7 @@ Partial Public Class frmMain
                                                                 btnARPZoom200.Click, btnARPZoom150.Click, btnARPZoom100.Click, btnLBXFitWidth.Click,
                                                                 btnARPFitWidth.Click, btnARPZoom50.Click, btnLbxZoom50.Click
 
-        Dim TempZoom As New ToolStripMenuItem
-
-        TempZoom = CType(sender, ToolStripMenuItem)
+        Dim TempZoom As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
         ' ActiveImage codes: 1 = imgARP2, 2 = imgARP1, 3 = imgLBX2, 4 = imgLBX1. Any other value
         ' leaves every viewer unchanged.
@@ -277,8 +275,7 @@ Partial Public Class frmMain
 
     ' Handles which image is currently in focus
     Private Sub Image_ClickEvent(sender As Object, e As EventArgs) Handles imgLBX1.Click, imgLBX2.Click, imgARP1.Click, imgARP2.Click
-        Dim TempImage As New Viscomsoft.Net.ImageViewer.ImageViewer
-        TempImage = CType(sender, Viscomsoft.Net.ImageViewer.ImageViewer)
+        Dim TempImage As Viscomsoft.Net.ImageViewer.ImageViewer = CType(sender, Viscomsoft.Net.ImageViewer.ImageViewer)
 
         ' The clicked viewer's panel is shaded and its partner panel cleared, so exactly one panel
         ' per tab shows as active.
@@ -346,7 +343,7 @@ Partial Public Class frmMain
             ShowLbxCouponImages(CouponIndex, 0, CDDrive)
         End If
     End Sub
-    Private Sub ImageAugment(sender As Object, e As EventArgs) Handles btnARPCopy.Click, btnLbxCopy.Click
+    Private Sub btnCopy_Click(sender As Object, e As EventArgs) Handles btnARPCopy.Click, btnLbxCopy.Click
         frmImage.Show()
     End Sub
 
@@ -368,7 +365,7 @@ Partial Public Class frmMain
 
             imgARP2.View = 9
             imgARP2.LoadImage("")
-            imgARP2.MouseTrackMode = 0
+            imgARP2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.None
             imgARP2.Refresh()
 
             tabARP.SelectedIndex = 0
@@ -387,7 +384,7 @@ Partial Public Class frmMain
 
             imgLBX2.View = 9
             imgLBX2.LoadImage("")
-            imgLBX2.MouseTrackMode = 0
+            imgLBX2.MouseTrackMode = Viscomsoft.Net.ImageViewer.ImageViewer.MouseTrackModeType.None
             imgLBX2.Refresh()
 
             tabLbx.SelectedIndex = 0
@@ -403,16 +400,16 @@ Partial Public Class frmMain
     ''' </summary>
     Public Function FindCDDrive(FileName As String) As String
         Dim FoundDrive As String = ""
-        Dim CDDiveList As New Collection
+        Dim CDDriveList As New Collection
         For i As Integer = 0 To My.Computer.FileSystem.Drives.Count - 1
             If My.Computer.FileSystem.Drives(i).DriveType = DriveType.CDRom Then
-                CDDiveList.Add(My.Computer.FileSystem.Drives(i).Name)
+                CDDriveList.Add(My.Computer.FileSystem.Drives(i).Name)
             End If
         Next
         ' Collection items are 1-based, hence 1 To Count.
-        For i = 1 To CDDiveList.Count
-            If My.Computer.FileSystem.FileExists(CStr(CDDiveList.Item(i) & FileName)) Then
-                FoundDrive = CStr(CDDiveList.Item(i))
+        For i = 1 To CDDriveList.Count
+            If My.Computer.FileSystem.FileExists(CStr(CDDriveList.Item(i) & FileName)) Then
+                FoundDrive = CStr(CDDriveList.Item(i))
             End If
         Next
         Return FoundDrive

@@ -71,7 +71,7 @@ Public Class RemoteTests
         Dim ports = Environment.GetEnvironmentVariable("SQLSERVER_PORTS")
         Environment.SetEnvironmentVariable("SQLSERVER_PORTS", Nothing)
         RunSta(Sub()
-                   CallPrivate(Forms.frmMain, "Form1_Load", Forms.frmMain, EventArgs.Empty)
+                   CallPrivate(Forms.frmMain, "frmMain_Load", Forms.frmMain, EventArgs.Empty)
                    restored = Forms.frmMain.SQLConnectionString
                    Dim f = Shown(New frmDB)
                    Environment.SetEnvironmentVariable("SQLSERVER_PORTS", ports)
@@ -130,7 +130,7 @@ Public Class RemoteTests
         FreshDatabases()
         Dim places As New List(Of String)
         RunSta(Sub()
-                   CallPrivate(Forms.frmMain, "Form1_Load", Forms.frmMain, EventArgs.Empty)
+                   CallPrivate(Forms.frmMain, "frmMain_Load", Forms.frmMain, EventArgs.Empty)
                    Dim admin = Shown(Forms.frmAdmin)
                    admin.txtUserName.Text = "mover" : admin.txtPass1.Text = "Passw0rd1" : admin.txtPass2.Text = "Passw0rd1"
                    Click(admin, "btnAddUser_Click")
