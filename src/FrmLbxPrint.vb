@@ -44,7 +44,7 @@ Public Class frmLbxPrint
             strCDlocation = FilePath
         End If
         
-        Dim clsEncrypt As New clsEncrypt
+        Dim encrypter As New clsEncrypt
 
         Dim ImageXMLDoc As New System.Xml.XmlDocument
 
@@ -56,7 +56,7 @@ Public Class frmLbxPrint
         Else
             ' The index file is encrypted on disk. It is decrypted into memory and parsed from
             ' there.
-            Dim memStreamXML As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & "lockbox.xml", clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+            Dim memStreamXML As New System.IO.MemoryStream(encrypter.EncryptOrDecryptStream(strCDlocation & "lockbox.xml", encrypter.CreateKey("ENCRYPTION_KEY"), encrypter.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
             Dim srXML As New System.IO.StreamReader(memStreamXML)
             ImageXMLDoc.LoadXml(srXML.ReadToEnd)
             srXML.Close()
@@ -94,28 +94,28 @@ Public Class frmLbxPrint
             ' their boxes are ticked. The first failing field stops the scan. A document with no
             ' matching field name passes that filter.
             For Each ImageXmlNode In ImageXmlNodeList
-                Dim node_list As System.Xml.XmlNodeList = ImageXmlNode.SelectNodes("CheckData/Field")
+                Dim fieldNodes As System.Xml.XmlNodeList = ImageXmlNode.SelectNodes("CheckData/Field")
                 Dim blnSkipDoc As Boolean = False
-                For Each CheckDataNode As System.Xml.XmlNode In node_list
+                For Each fieldNode As System.Xml.XmlNode In fieldNodes
                     ' This is an exact string compare against the combo box text, which the user
                     ' can also type into. An empty box matches only documents whose lockbox value
                     ' is empty.
-                    If CheckDataNode.ChildNodes(0).InnerXml = "Lockbox Number" And CheckDataNode.ChildNodes(1).InnerXml <> cboLockbox.Text Then
+                    If fieldNode.ChildNodes(0).InnerXml = "Lockbox Number" And fieldNode.ChildNodes(1).InnerXml <> cboLockbox.Text Then
                         blnSkipDoc = True
                         Exit For
                     End If
                     If chkBatch.Checked = True Then
-                        If CheckDataNode.ChildNodes(0).InnerXml = "Batch Number" And CheckDataNode.ChildNodes(1).InnerXml <> txtBatch.Text Then
+                        If fieldNode.ChildNodes(0).InnerXml = "Batch Number" And fieldNode.ChildNodes(1).InnerXml <> txtBatch.Text Then
                             blnSkipDoc = True
                             Exit For
                         End If
                     End If
                     If chkDate.Checked = True Then
-                        If CheckDataNode.ChildNodes(0).InnerXml = "Process Date" Then
+                        If fieldNode.ChildNodes(0).InnerXml = "Process Date" Then
                             ' Both bounds are compared as parsed dates, so items on the From and
                             ' To days themselves are included. A value that CDate cannot parse
                             ' throws and ends the whole run.
-                            If CDate(CheckDataNode.ChildNodes(1).InnerXml) < CDate(dtpFrom.Text) Or CDate(CheckDataNode.ChildNodes(1).InnerXml) > CDate(dtpTo.Text) Then
+                            If CDate(fieldNode.ChildNodes(1).InnerXml) < CDate(dtpFrom.Text) Or CDate(fieldNode.ChildNodes(1).InnerXml) > CDate(dtpTo.Text) Then
                                 blnSkipDoc = True
                                 Exit For
                             End If
@@ -127,7 +127,7 @@ Public Class frmLbxPrint
                     ' Document children are read by position: 0 is the transaction, 3 the
                     ' processed date, 4 the front file, 5 the rear file, 7 the batch. Reordering
                     ' the XML breaks every caption and image lookup.
-                    Dim FrontMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(4).InnerXml, clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+                    Dim FrontMemStream As New System.IO.MemoryStream(encrypter.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(4).InnerXml, encrypter.CreateKey("ENCRYPTION_KEY"), encrypter.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
                     Dim imgFront As System.Drawing.Image = System.Drawing.Image.FromStream(FrontMemStream)
 
                     ' Fronts under 1000 pixels high are treated as small items. Anything taller
@@ -175,7 +175,7 @@ Public Class frmLbxPrint
                             lboxPage.DrawText("Transaction: " & ImageXmlNode.ChildNodes(0).InnerXml.Substring(ImageXmlNode.ChildNodes(0).InnerXml.Length - 4), 4, 4.25, 2, 0.15)
                             lboxPage.DrawText("Batch: " & ImageXmlNode.ChildNodes(7).InnerXml, 6, 4.25, 2, 0.15)
 
-                            Dim RearMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+                            Dim RearMemStream As New System.IO.MemoryStream(encrypter.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, encrypter.CreateKey("ENCRYPTION_KEY"), encrypter.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
                             Dim imgBack As System.Drawing.Image = System.Drawing.Image.FromStream(RearMemStream)
                             lboxPage.DrawImage(imgBack, 1, 5, 6.5, 3)
                             lboxPage.DrawText("Date Processed: " & ImageXmlNode.ChildNodes(3).InnerXml, 2, 8.25, 2, 0.15)
@@ -203,7 +203,7 @@ Public Class frmLbxPrint
                         lboxPage = New GrapeCity.ActiveReports.Document.Section.Page
                         ' The back of a large item goes on its own following page.
                         If rbBack.Checked = True Then
-                            Dim RearMemStream As New System.IO.MemoryStream(clsEncrypt.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, clsEncrypt.CreateKey("ENCRYPTION_KEY"), clsEncrypt.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
+                            Dim RearMemStream As New System.IO.MemoryStream(encrypter.EncryptOrDecryptStream(strCDlocation & ImageXmlNode.ChildNodes(5).InnerXml, encrypter.CreateKey("ENCRYPTION_KEY"), encrypter.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray())
                             Dim imgBack As System.Drawing.Image = System.Drawing.Image.FromStream(RearMemStream)
                             lboxPage.DrawImage(imgBack, 1, 0, 8.5, 10.5)
                             lboxPage.DrawText("Date Processed: " & ImageXmlNode.ChildNodes(3).InnerXml, 2, 10.75, 2, 0.15)
@@ -242,7 +242,7 @@ Public Class frmLbxPrint
 
     End Sub
 
-    Private Sub frmPrint_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmLbxPrint_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The search source is unavailable for the Local location and when the grid has no rows.
         ' So GetLbxImagesFromSearch only runs for Demo or the server.
         If frmMain.SQLLocation = "Local" Then
@@ -278,10 +278,10 @@ Public Class frmLbxPrint
             If frmMain.SQLLocation = "Demo" Then
                 ' Demo reads the local Demo.sdf file. Every other location reached here uses the
                 ' server connection string.
-                Using MySqlConnection As New System.Data.SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
-                    MySqlConnection.Open()
-                    Dim myCommand As New System.Data.SqlServerCe.SqlCeCommand(strSQL, MySqlConnection)
-                    myCommand.Parameters.AddWithValue("@trans_id", CStr(lboxRow.Cells(0).Value & ""))
+                Using ceConn As New System.Data.SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
+                    ceConn.Open()
+                    Dim myCommand As New System.Data.SqlServerCe.SqlCeCommand(strSQL, ceConn)
+                    myCommand.Parameters.AddWithValue("@trans_id", lboxRow.Cells(0).Value & "")
                     Dim imgReader As System.Data.SqlServerCe.SqlCeDataReader = myCommand.ExecuteReader()
                     Do While imgReader.Read()
                         ' Column 0 is the front image bytes, column 1 the rear, column 2 the
@@ -359,13 +359,13 @@ Public Class frmLbxPrint
                         End If
                     Loop
                     imgReader.Close()
-                    MySqlConnection.Close()
+                    ceConn.Close()
                 End Using
             Else
-                Using MySqlConnection As New System.Data.SqlClient.SqlConnection(frmMain.SQLConnectionString)
-                    MySqlConnection.Open()
-                    Dim myCommand As New System.Data.SqlClient.SqlCommand(strSQL, MySqlConnection)
-                    myCommand.Parameters.AddWithValue("@trans_id", CStr(lboxRow.Cells(0).Value & ""))
+                Using sqlConn As New System.Data.SqlClient.SqlConnection(frmMain.SQLConnectionString)
+                    sqlConn.Open()
+                    Dim myCommand As New System.Data.SqlClient.SqlCommand(strSQL, sqlConn)
+                    myCommand.Parameters.AddWithValue("@trans_id", lboxRow.Cells(0).Value & "")
                     Dim imgReader As System.Data.SqlClient.SqlDataReader = myCommand.ExecuteReader()
                     Do While imgReader.Read()
                         Dim myStream As System.IO.MemoryStream = New System.IO.MemoryStream(imgReader.GetSqlBinary(0))
@@ -432,7 +432,7 @@ Public Class frmLbxPrint
                         End If
                     Loop
                     imgReader.Close()
-                    MySqlConnection.Close()
+                    sqlConn.Close()
                 End Using
             End If
             frmMain.ssProgress.Value += 1

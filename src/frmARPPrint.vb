@@ -37,9 +37,7 @@ Public Class frmARPPrint
             decryptedStream = New MemoryStream(encrypter.EncryptOrDecryptStream(driveName & "arp.xml", encrypter.CreateKey("<ENCRYPTION_KEY>"), encrypter.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
 
             Dim reader As New StreamReader(decryptedStream)
-            Dim arpXmlContents As String = ""
-            arpXmlContents = reader.ReadToEnd()
-            arpXml.LoadXml(arpXmlContents)
+            arpXml.LoadXml(reader.ReadToEnd())
             reader.Close()
             decryptedStream.Close()
         Else
@@ -72,7 +70,7 @@ Public Class frmARPPrint
 
         Dim arpReport As New GrapeCity.ActiveReports.SectionReport
         Dim arpPage As New GrapeCity.ActiveReports.Document.Section.Page
-        Dim arpInt As Integer = 1
+        Dim intDocCounter As Integer = 1
 
         ' The progress bar advances once per Document node, including skipped ones, so it ends
         ' exactly at Maximum.
@@ -100,8 +98,8 @@ Public Class frmARPPrint
             frontFile = driveName & tranNode.ChildNodes(4).InnerXml
             imgStream = New MemoryStream(encrypter.EncryptOrDecryptStream(frontFile, encrypter.CreateKey("<ENCRYPTION_KEY>"), encrypter.CreateIV("<ENCRYPTION_IV>"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray)
             Try
-                ' An unreadable front image skips the document before arpInt changes, so no empty
-                ' slot is left on the page.
+                ' An unreadable front image skips the document before intDocCounter changes, so no
+                ' empty slot is left on the page.
                 frontImage = Drawing.Image.FromStream(imgStream)
             Catch ex As Exception
                 GoTo NextDoc
@@ -110,7 +108,7 @@ Public Class frmARPPrint
                 ' Front-only mode places three 3-inch images at 0.5, 4 and 7.5 inches, each with a
                 ' caption 3.05 inches below its top. For slot 2, the image spans 4 to 7 and the
                 ' caption sits at 7.05.
-                Select Case arpInt
+                Select Case intDocCounter
                     Case 1
                         arpPage.DrawImage(frontImage, 1, 0.5, 6.5, 3)
                         arpPage.DrawText("Date Processed: " & tranNode.ChildNodes(3).InnerXml, 4, 3.55, 2, 0.15)
@@ -121,17 +119,17 @@ Public Class frmARPPrint
                         arpPage.DrawImage(frontImage, 1, 7.5, 6.5, 3)
                         arpPage.DrawText("Date Processed: " & tranNode.ChildNodes(3).InnerXml, 4, 10.55, 2, 0.15)
                 End Select
-                arpInt += 1
+                intDocCounter += 1
                 ' The third image fills the page, so the page is added and the slot counter
                 ' restarts.
-                If arpInt > 3 Then
+                If intDocCounter > 3 Then
                     arpReport.Document.Pages.Add(arpPage)
                     arpPage = New GrapeCity.ActiveReports.Document.Section.Page
-                    arpInt = 1
+                    intDocCounter = 1
                 End If
             Else
-                ' Front-and-back mode adds one page per item right away and leaves arpInt at 1, so
-                ' no partial page is left for the final flush.
+                ' Front-and-back mode adds one page per item right away and leaves intDocCounter at 1,
+                ' so no partial page is left for the final flush.
                 arpPage.DrawImage(frontImage, 1, 1, 6.5, 3)
                 arpPage.DrawText("Date Processed: " & tranNode.ChildNodes(3).InnerXml, 4, 4.05, 2, 0.15)
 
@@ -148,9 +146,9 @@ NextDoc:
             My.Application.DoEvents()
         Next
 
-        ' arpInt is above 1 only when front-only mode leaves a partly filled page. With seven
-        ' items there are two full pages, then one page holding one image with arpInt at 2.
-        If arpInt > 1 Then
+        ' intDocCounter is above 1 only when front-only mode leaves a partly filled page. With seven
+        ' items there are two full pages, then one page holding one image with intDocCounter at 2.
+        If intDocCounter > 1 Then
             arpReport.Document.Pages.Add(arpPage)
         End If
         frmMain.ssInfo.Text = "Printing Items..."
@@ -168,8 +166,6 @@ NextDoc:
     End Sub
 
     Private Sub GetARPImagesFromSearch()
-        Dim cdNumber As Integer = 1
-
         frmMain.ssProgress.Maximum = frmMain.dgvARPItems.RowCount
         frmMain.ssProgress.Value = 0
         frmMain.ssProgress.Minimum = 0
@@ -179,7 +175,7 @@ NextDoc:
 
         Dim arpReport As New GrapeCity.ActiveReports.SectionReport
         Dim arpPage As New GrapeCity.ActiveReports.Document.Section.Page
-        Dim arpInt As Integer = 1
+        Dim intDocCounter As Integer = 1
 
         For Each row As DataGridViewRow In frmMain.dgvARPItems.Rows
             ' One id can return several rows, and each is printed as a separate item in doc_type
@@ -203,7 +199,7 @@ NextDoc:
                         End Try
 
                         If rbFront.Checked Then
-                            Select Case arpInt
+                            Select Case intDocCounter
                                 Case 1
                                     arpPage.DrawImage(frontImage, 1, 0.5, 6.5, 3)
                                     ' Search captions sit 3.25 inches below the image top, at x = 2.
@@ -216,11 +212,11 @@ NextDoc:
                                     arpPage.DrawImage(frontImage, 1, 7.5, 6.5, 3)
                                     arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 10.75, 2, 0.15)
                             End Select
-                            arpInt += 1
-                            If arpInt > 3 Then
+                            intDocCounter += 1
+                            If intDocCounter > 3 Then
                                 arpReport.Document.Pages.Add(arpPage)
                                 arpPage = New GrapeCity.ActiveReports.Document.Section.Page
-                                arpInt = 1
+                                intDocCounter = 1
                             End If
                         Else
                             arpPage.DrawImage(frontImage, 1, 1, 6.5, 3)
@@ -256,7 +252,7 @@ NextDoc:
                         End Try
 
                         If rbFront.Checked Then
-                            Select Case arpInt
+                            Select Case intDocCounter
                                 Case 1
                                     arpPage.DrawImage(frontImage, 1, 0.5, 6.5, 3)
                                     arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 3.75, 2, 0.15)
@@ -267,11 +263,11 @@ NextDoc:
                                     arpPage.DrawImage(frontImage, 1, 7.5, 6.5, 3)
                                     arpPage.DrawText("Date Processed: " & reader.GetDateTime(2), 2, 10.75, 2, 0.15)
                             End Select
-                            arpInt += 1
-                            If arpInt > 3 Then
+                            intDocCounter += 1
+                            If intDocCounter > 3 Then
                                 arpReport.Document.Pages.Add(arpPage)
                                 arpPage = New GrapeCity.ActiveReports.Document.Section.Page
-                                arpInt = 1
+                                intDocCounter = 1
                             End If
                         Else
                             arpPage.DrawImage(frontImage, 1, 1, 6.5, 3)
@@ -295,7 +291,7 @@ NextDoc:
             My.Application.DoEvents()
         Next
 
-        If arpInt > 1 Then
+        If intDocCounter > 1 Then
             arpReport.Document.Pages.Add(arpPage)
         End If
         frmMain.ssInfo.Text = "Printing Items..."
@@ -337,10 +333,8 @@ NextDoc:
             ElseIf rbSearch.Checked Then
                 GetARPImagesFromSearch()
             ElseIf rbFile.Checked Then
-                Dim tempFile As String = ""
                 frmMain.ssInfo.Text = "Extracting Zip File..."
-                Dim result As Boolean = frmMain.ExtractZipFile(tempFile)
-                If result Then
+                If frmMain.ExtractZipFile("") Then
                     ' The trailing separator is required because GetImagesFromCD appends file names
                     ' directly.
                     GetImagesFromCD(My.Utils.GetDataDirectory & "\Extract\")
@@ -362,18 +356,18 @@ NextDoc:
         Dim data As DataSet
 
         ' Single quotes in the user name are doubled so the name stays inside the string literal.
-        Dim myCommand As String = "SELECT accounts FROM User_Accounts WHERE user_id = '" & Replace(frmMain.UserName, "'", "''") & "' ORDER BY id"
+        Dim sql As String = "SELECT accounts FROM User_Accounts WHERE user_id = '" & Replace(frmMain.UserName, "'", "''") & "' ORDER BY id"
         Dim dbAccess As New clsDBconn
 
         If frmMain.SQLLocation = "Local" Then
             ConnectionString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            data = dbAccess.SQL_CE_Data_Reader(myCommand, ConnectionString)
+            data = dbAccess.SQL_CE_Data_Reader(sql, ConnectionString)
         ElseIf frmMain.SQLLocation = "Demo" Then
             ConnectionString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            data = dbAccess.SQL_CE_Data_Reader(myCommand, ConnectionString)
+            data = dbAccess.SQL_CE_Data_Reader(sql, ConnectionString)
         Else
             ConnectionString = frmMain.SQLConnectionString
-            data = dbAccess.SQL_Data_Reader(myCommand, ConnectionString)
+            data = dbAccess.SQL_Data_Reader(sql, ConnectionString)
         End If
 
         My.Application.DoEvents()
@@ -388,11 +382,11 @@ NextDoc:
         ' When the user has no assigned accounts, every distinct DDA value in ARP_Data is listed
         ' instead. The function returns True if either query found an account.
         If foundDDA = False Then
-            myCommand = "SELECT DISTINCT(field_value) FROM ARP_Data WHERE field_name = 'DDA Account'"
+            sql = "SELECT DISTINCT(field_value) FROM ARP_Data WHERE field_name = 'DDA Account'"
             If frmMain.SQLLocation = "Local" Or frmMain.SQLLocation = "Demo" Then
-                data = dbAccess.SQL_CE_Data_Reader(myCommand, ConnectionString)
+                data = dbAccess.SQL_CE_Data_Reader(sql, ConnectionString)
             Else
-                data = dbAccess.SQL_Data_Reader(myCommand, ConnectionString)
+                data = dbAccess.SQL_Data_Reader(sql, ConnectionString)
             End If
             My.Application.DoEvents()
             accReader = data.CreateDataReader
@@ -415,8 +409,8 @@ NextDoc:
         myDBConn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & driveName & "FTP004.MDB;Persist Security Info=True"
 
         myDBConn.Open()
-        Dim myCommand As String = "SELECT offset, posting_date FROM Checks ORDER BY offset"
-        Dim cmdSelect As New OleDbCommand(myCommand, myDBConn)
+        Dim sql As String = "SELECT offset, posting_date FROM Checks ORDER BY offset"
+        Dim cmdSelect As New OleDbCommand(sql, myDBConn)
 
         Dim reader As OleDb.OleDbDataReader = cmdSelect.ExecuteReader()
 
@@ -428,9 +422,9 @@ NextDoc:
 
         ' The last file whose name ends in upper-case "DAT" is kept. If none match, dataFile stays
         ' empty and opening the stream fails.
-        For bfx As Integer = 0 To binFiles.Count - 1
-            If binFiles(bfx).EndsWith("DAT") Then
-                dataFile = binFiles(bfx)
+        For i As Integer = 0 To binFiles.Count - 1
+            If binFiles(i).EndsWith("DAT") Then
+                dataFile = binFiles(i)
             End If
         Next
 
@@ -438,9 +432,6 @@ NextDoc:
         Dim initialCheck As Boolean = True
         Dim lastOffset As Integer = 1
         Dim checkLength As Integer = 0
-        Dim arpReport As New GrapeCity.ActiveReports.SectionReport
-        Dim arpPage As New GrapeCity.ActiveReports.Document.Section.Page
-        Dim arpInt As Integer = 1
 
         Do While reader.Read
             ' The first row only supplies a start offset. Each record is cut out when the
@@ -449,37 +440,37 @@ NextDoc:
                 ' A record runs from just past the previous row's offset to four bytes before this
                 ' row's offset. With offsets 100 and 600, checkLength is 496 and reading starts at
                 ' position 103. VB array bounds are inclusive, so the upper bound checkLength - 1
-                ' gives arpCheckF exactly the checkLength bytes read.
+                ' gives recordBytes exactly the checkLength bytes read.
                 checkLength = reader("offset") - lastOffset - 4
-                Dim arpCheckF(checkLength - 1) As Byte
+                Dim recordBytes(checkLength - 1) As Byte
                 Dim fileSubF As FileStream
                 Dim fileSubB As FileStream
 
                 binfs.Position = lastOffset + 3
-                binfs.Read(arpCheckF, 0, checkLength)
+                binfs.Read(recordBytes, 0, checkLength)
                 Dim imageTag As String = "9300710070009101"
                 Dim sb As New System.Text.StringBuilder
                 Dim y As Integer
-                Dim yst As String
+                Dim hexText As String
                 Dim pos As Integer
 
-                For y = 0 To arpCheckF.Length - 1
-                    sb.Append(arpCheckF(y).ToString("x2"))
+                For y = 0 To recordBytes.Length - 1
+                    sb.Append(recordBytes(y).ToString("x2"))
                 Next
-                yst = sb.ToString
+                hexText = sb.ToString
                 ' Each byte is written as two hex characters, so pos / 2 turns a character index
                 ' back into a byte index. The +8 keeps the first four tag bytes with the front
                 ' part. A tag found at character 40 gives pos 48, so the front file gets 24 bytes.
                 ' If the tag is not found, pos is 7 and 7 / 2 rounds to 4.
-                pos = yst.IndexOf(imageTag) + 8
+                pos = hexText.IndexOf(imageTag) + 8
                 ' The same fixed file names are used for every record, so each record overwrites
                 ' the previous one.
                 fileSubF = New FileStream("C:\ARPF.abc", FileMode.Create)
-                fileSubF.Write(arpCheckF, 0, pos / 2)
+                fileSubF.Write(recordBytes, 0, pos / 2)
                 fileSubF.Close()
 
                 fileSubB = New FileStream("C:\ARPB.abc", FileMode.Create)
-                fileSubB.Write(arpCheckF, pos / 2, arpCheckF.Length - (pos / 2))
+                fileSubB.Write(recordBytes, pos / 2, recordBytes.Length - (pos / 2))
                 fileSubB.Close()
             End If
             lastOffset = reader("offset")

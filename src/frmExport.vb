@@ -78,8 +78,8 @@ Public Class frmExport
     Private Sub ExportLbxXMLFromCD()
         Dim objDbConn As New clsDBconn
         Dim ds As DataSet
-        Dim kstr As String
-        Dim [cstr] As String
+        Dim sql As String
+        Dim connString As String
         'Exports items from CD No. to an XML file
         Application.DoEvents()
         fbd.Description = "Select the folder in which to create the export file."
@@ -101,19 +101,19 @@ Public Class frmExport
             Dim root, doc, elData, elField, elValue As XmlElement
             'Get data
             'Build the SQL string depending on the connection type
-            kstr = "SELECT id, cd_no, trans_id FROM Item WHERE cd_no = " & txtCD.Value & " AND doc_type = 'Check' ORDER BY id"
+            sql = "SELECT id, cd_no, trans_id FROM Item WHERE cd_no = " & txtCD.Value & " AND doc_type = 'Check' ORDER BY id"
             ' "Local" and "Demo" read SQL Server Compact files from the data directory through
             ' SQL_CE_Data_Reader. Any other SQLLocation value uses the central connection string
             ' through SQL_Data_Reader.
             If frmMain.SQLLocation = "Local" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             ElseIf frmMain.SQLLocation = "Demo" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             Else
-                [cstr] = frmMain.SQLConnectionString
-                ds = objDbConn.SQL_Data_Reader(kstr, [cstr])
+                connString = frmMain.SQLConnectionString
+                ds = objDbConn.SQL_Data_Reader(sql, connString)
             End If
             'Check to see if anything was returned
             If ds.Tables.Count = 0 Then
@@ -159,8 +159,8 @@ Public Class frmExport
                     If frmMain.SQLLocation = "Local" Then
                         ' The id spliced into the text is an Integer read from the item query, so
                         ' only digits enter the SQL here.
-                        kstr = "SELECT field_name,field_value FROM Data WHERE doc_id = '" & reader.GetInt32(0) & "' ORDER BY id"
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
+                        sql = "SELECT field_name,field_value FROM Data WHERE doc_id = '" & reader.GetInt32(0) & "' ORDER BY id"
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         While dr.Read
                             elField = WriteXmlDoc.CreateElement("Field")
@@ -180,12 +180,12 @@ Public Class frmExport
                         End While
                         dr.Close()
                     ElseIf frmMain.SQLLocation = "Demo" Then
-                        kstr = "SELECT field_name,field_value FROM Data WHERE doc_id = '" & reader.GetInt32(0) & "' ORDER BY id"
+                        sql = "SELECT field_name,field_value FROM Data WHERE doc_id = '" & reader.GetInt32(0) & "' ORDER BY id"
                         ' Demo opens and closes its own connection for every item, while Local
                         ' reuses cn1. The per-item cost therefore differs by location.
                         Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                         cn2.Open()
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         While dr.Read
                             elField = WriteXmlDoc.CreateElement("Field")
@@ -204,10 +204,10 @@ Public Class frmExport
                         ' This branch reads the id with GetInt64, while the Compact branches read
                         ' it with GetInt32. The typed getter must match the column type the query
                         ' returns.
-                        kstr = "SELECT field_name,field_value FROM Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
+                        sql = "SELECT field_name,field_value FROM Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
                         Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                         cn2.Open()
-                        Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
+                        Dim cmd As New SqlClient.SqlCommand(sql, cn2)
                         Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                         While dr.Read
                             elField = WriteXmlDoc.CreateElement("Field")
@@ -291,13 +291,13 @@ Public Class frmExport
                 elData = WriteXmlDoc.CreateElement("CheckData")
                 'All field info will be held in the Field key
                 'Get data fields
-                Dim kstr As String = "SELECT field_name,field_value FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE Item.trans_id = @trans_id ORDER BY Data.id"
+                Dim sql As String = "SELECT field_name,field_value FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE Item.trans_id = @trans_id ORDER BY Data.id"
                 ' The grid value is passed as a parameter, so it never becomes part of the SQL
                 ' text. Joining on both trans_id and doc_id limits the fields to documents of that
                 ' transaction.
                 Dim transId As String = Convert.ToString(row.Cells(0).Value)
                 If frmMain.SQLLocation = "Local" Then
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
                     cmd.Parameters.AddWithValue("@trans_id", transId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     While dr.Read
@@ -315,7 +315,7 @@ Public Class frmExport
                 ElseIf frmMain.SQLLocation = "Demo" Then
                     Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                     cn2.Open()
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
                     cmd.Parameters.AddWithValue("@trans_id", transId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     'Loop through DataReader and add each field to the XML file
@@ -335,7 +335,7 @@ Public Class frmExport
                 Else
                     Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                     cn2.Open()
-                    Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
+                    Dim cmd As New SqlClient.SqlCommand(sql, cn2)
                     cmd.Parameters.AddWithValue("@trans_id", transId)
                     Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                     'Loop through DataReader and add each field to the XML file
@@ -378,8 +378,8 @@ Public Class frmExport
         'Exports items from CD No. to a text file
         Dim objDbConn As New clsDBconn
         Dim ds As DataSet
-        Dim kstr As String
-        Dim [cstr] As String
+        Dim sql As String
+        Dim connString As String
         Application.DoEvents()
         fbd.Description = "Select the folder in which to create the export file."
         If fbd.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
@@ -394,16 +394,16 @@ Public Class frmExport
                 My.Computer.FileSystem.DeleteFile(fbd.SelectedPath & "\lockbox.txt")
             End If
             'Get data
-            kstr = "SELECT id, cd_no FROM Item WHERE cd_no = " & txtCD.Value & " ORDER BY id"
+            sql = "SELECT id, cd_no FROM Item WHERE cd_no = " & txtCD.Value & " ORDER BY id"
             If frmMain.SQLLocation = "Local" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             ElseIf frmMain.SQLLocation = "Demo" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             Else
-                [cstr] = frmMain.SQLConnectionString
-                ds = objDbConn.SQL_Data_Reader(kstr, [cstr])
+                connString = frmMain.SQLConnectionString
+                ds = objDbConn.SQL_Data_Reader(sql, connString)
             End If
             'Check to see if anything was returned
             If ds.Tables.Count = 0 Then
@@ -425,11 +425,11 @@ Public Class frmExport
                 Do While reader.Read
                     'Get data fields
                     'Build the SQL string depending on the connection type
-                    kstr = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader(0) & "' ORDER BY doc_type,Data.id"
+                    sql = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader(0) & "' ORDER BY doc_type,Data.id"
                     'Create StringBuilder to append item values
                     Dim sb As New System.Text.StringBuilder()
                     If frmMain.SQLLocation = "Local" Then
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         Dim key As Integer = 0
                         Dim firstLoop As Boolean = True
@@ -479,10 +479,10 @@ Public Class frmExport
                     ElseIf frmMain.SQLLocation = "Demo" Then
                         ' Demo builds its own query text; Local and central use the text built
                         ' before the branch.
-                        kstr = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader(0) & "' ORDER BY doc_type,Data.id"
+                        sql = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE doc_id = '" & reader(0) & "' ORDER BY doc_type,Data.id"
                         Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                         cn2.Open()
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         Dim key As Integer = 0
                         Dim firstLoop As Boolean = True
@@ -526,7 +526,7 @@ Public Class frmExport
                     Else
                         Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                         cn2.Open()
-                        Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
+                        Dim cmd As New SqlClient.SqlCommand(sql, cn2)
                         Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                         Dim key As Integer = 0
                         Dim firstLoop As Boolean = True
@@ -618,12 +618,12 @@ Public Class frmExport
             For Each row As DataGridViewRow In frmMain.dgvLbxItems.Rows
                 'Get data fields
                 'Build the SQL string depending on the connection type
-                Dim kstr As String = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE Item.trans_id = @trans_id ORDER BY doc_type,Data.id"
+                Dim sql As String = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE Item.trans_id = @trans_id ORDER BY doc_type,Data.id"
                 Dim transId As String = Convert.ToString(row.Cells(0).Value)
                 'Create StringBuilder to append item values
                 Dim sb As New System.Text.StringBuilder()
                 If frmMain.SQLLocation = "Local" Then
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
                     cmd.Parameters.AddWithValue("@trans_id", transId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     Dim key As Integer = 0
@@ -669,10 +669,10 @@ Public Class frmExport
                     dr.Close()
                 ElseIf frmMain.SQLLocation = "Demo" Then
                     ' Demo reassigns the same query text before running it on its own connection.
-                    kstr = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE Item.trans_id = @trans_id ORDER BY doc_type,Data.id"
+                    sql = "SELECT item.trans_id,doc_type,field_value,Item.id FROM Data INNER JOIN Item ON Data.trans_id = Item.trans_id AND Data.doc_id = Item.id WHERE Item.trans_id = @trans_id ORDER BY doc_type,Data.id"
                     Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                     cn2.Open()
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
                     cmd.Parameters.AddWithValue("@trans_id", transId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     Dim key As Integer = 0
@@ -716,7 +716,7 @@ Public Class frmExport
                 Else
                     Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                     cn2.Open()
-                    Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
+                    Dim cmd As New SqlClient.SqlCommand(sql, cn2)
                     cmd.Parameters.AddWithValue("@trans_id", transId)
                     Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                     Dim key As Integer = 0
@@ -810,8 +810,8 @@ Public Class frmExport
     Private Sub ExportARPXMLFromCD()
         Dim objDbConn As New clsDBconn
         Dim ds As DataSet
-        Dim kstr As String
-        Dim [cstr] As String
+        Dim sql As String
+        Dim connString As String
         'Exports items from CD No. to an XML file
         Application.DoEvents()
         fbd.Description = "Select the folder in which to create the export file."
@@ -829,16 +829,16 @@ Public Class frmExport
             Dim root, doc, elData, elField, elValue As XmlElement
             'Get data
             'Build the SQL string depending on the connection type
-            kstr = "SELECT id, cd_no, trans_id, doc_type FROM ARP_Item WHERE cd_no = " & txtCD.Value & " ORDER BY id"
+            sql = "SELECT id, cd_no, trans_id, doc_type FROM ARP_Item WHERE cd_no = " & txtCD.Value & " ORDER BY id"
             If frmMain.SQLLocation = "Local" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             ElseIf frmMain.SQLLocation = "Demo" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             Else
-                [cstr] = frmMain.SQLConnectionString
-                ds = objDbConn.SQL_Data_Reader(kstr, [cstr])
+                connString = frmMain.SQLConnectionString
+                ds = objDbConn.SQL_Data_Reader(sql, connString)
             End If
             'Check to see if anything was returned
             If ds.Tables.Count = 0 Then
@@ -882,9 +882,9 @@ Public Class frmExport
                     'All field info will be held in the Field key
                     'Get data fields
                     'Build the SQL string depending on the connection type
-                    kstr = "SELECT field_name,field_value FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
+                    sql = "SELECT field_name,field_value FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
                     If frmMain.SQLLocation = "Local" Then
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         While dr.Read
                             elField = WriteXmlDoc.CreateElement("Field")
@@ -899,10 +899,10 @@ Public Class frmExport
                         End While
                         dr.Close()
                     ElseIf frmMain.SQLLocation = "Demo" Then
-                        kstr = "SELECT field_name,field_value FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
+                        sql = "SELECT field_name,field_value FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
                         Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                         cn2.Open()
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         While dr.Read
                             elField = WriteXmlDoc.CreateElement("Field")
@@ -920,7 +920,7 @@ Public Class frmExport
                     Else
                         Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                         cn2.Open()
-                        Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
+                        Dim cmd As New SqlClient.SqlCommand(sql, cn2)
                         Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                         While dr.Read
                             elField = WriteXmlDoc.CreateElement("Field")
@@ -956,7 +956,7 @@ Public Class frmExport
         End If
     End Sub
     ''' <summary>
-    ''' Writes arp.xml from dgvARPItems. Column 0 is the transaction number, column 1 the CD and
+    ''' Writes arp.xml from dgvARPItems. Column 0 is the ARP_Item id, column 1 the CD and
     ''' column 2 the document type.
     ''' </summary>
     Private Sub ExportARPXMLFromSearch()
@@ -1003,13 +1003,13 @@ Public Class frmExport
                 elData = WriteXmlDoc.CreateElement("CheckData")
                 'All field info will be held in the Field key
                 'Get data fields
-                Dim kstr As String = "SELECT field_name,field_value FROM ARP_Data INNER JOIN ARP_Item ON ARP_Data.trans_id = ARP_Item.trans_id AND ARP_Data.doc_id = ARP_Item.id WHERE ARP_Item.id = @trans_id ORDER BY ARP_Data.id"
+                Dim sql As String = "SELECT field_name,field_value FROM ARP_Data INNER JOIN ARP_Item ON ARP_Data.trans_id = ARP_Item.trans_id AND ARP_Data.doc_id = ARP_Item.id WHERE ARP_Item.id = @trans_id ORDER BY ARP_Data.id"
                 ' The grid value is passed as a parameter, so it never becomes part of the SQL
                 ' text.
-                Dim transId As String = Convert.ToString(row.Cells(0).Value)
+                Dim itemId As String = Convert.ToString(row.Cells(0).Value)
                 If frmMain.SQLLocation = "Local" Then
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
-                    cmd.Parameters.AddWithValue("@trans_id", transId)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
+                    cmd.Parameters.AddWithValue("@trans_id", itemId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     While dr.Read
                         elField = WriteXmlDoc.CreateElement("Field")
@@ -1026,8 +1026,8 @@ Public Class frmExport
                 ElseIf frmMain.SQLLocation = "Demo" Then
                     Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                     cn2.Open()
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
-                    cmd.Parameters.AddWithValue("@trans_id", transId)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
+                    cmd.Parameters.AddWithValue("@trans_id", itemId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     'Loop through DataReader and add each field to the XML file
                     While dr.Read
@@ -1046,8 +1046,8 @@ Public Class frmExport
                 Else
                     Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                     cn2.Open()
-                    Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
-                    cmd.Parameters.AddWithValue("@trans_id", transId)
+                    Dim cmd As New SqlClient.SqlCommand(sql, cn2)
+                    cmd.Parameters.AddWithValue("@trans_id", itemId)
                     Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                     'Loop through DataReader and add each field to the XML file
                     While dr.Read
@@ -1088,8 +1088,8 @@ Public Class frmExport
         'Exports ARP items to a text file
         Dim objDbConn As New clsDBconn
         Dim ds As DataSet
-        Dim kstr As String
-        Dim [cstr] As String
+        Dim sql As String
+        Dim connString As String
         Application.DoEvents()
         fbd.Description = "Select the folder in which to create the export file."
         If fbd.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
@@ -1106,16 +1106,16 @@ Public Class frmExport
                 My.Computer.FileSystem.DeleteFile(fbd.SelectedPath & "\arp-deposited-items.txt")
             End If
             'Get data
-            kstr = "SELECT id, cd_no, doc_type FROM ARP_Item WHERE cd_no = " & txtCD.Value & " ORDER BY id"
+            sql = "SELECT id, cd_no, doc_type FROM ARP_Item WHERE cd_no = " & txtCD.Value & " ORDER BY id"
             If frmMain.SQLLocation = "Local" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             ElseIf frmMain.SQLLocation = "Demo" Then
-                [cstr] = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
-                ds = objDbConn.SQL_CE_Data_Reader(kstr, [cstr])
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091"
+                ds = objDbConn.SQL_CE_Data_Reader(sql, connString)
             Else
-                [cstr] = frmMain.SQLConnectionString
-                ds = objDbConn.SQL_Data_Reader(kstr, [cstr])
+                connString = frmMain.SQLConnectionString
+                ds = objDbConn.SQL_Data_Reader(sql, connString)
             End If
             'Check to see if anything was returned
             If ds.Tables.Count = 0 Then
@@ -1147,11 +1147,11 @@ Public Class frmExport
                     Dim strDepositAmt As String = ""
                     'Get data fields
                     'Build the SQL string depending on the connection type
-                    kstr = "SELECT field_value, field_name FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
+                    sql = "SELECT field_value, field_name FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
                     'Create StringBuilder to append item values
                     Dim sb As New System.Text.StringBuilder()
                     If frmMain.SQLLocation = "Local" Then
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         While dr.Read
                             ' Field names must match these strings exactly. Any other name is
@@ -1178,10 +1178,10 @@ Public Class frmExport
                         dr.Close()
                     ElseIf frmMain.SQLLocation = "Demo" Then
                         ' Demo rebuilds the same query text.
-                        kstr = "SELECT field_value, field_name FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
+                        sql = "SELECT field_value, field_name FROM ARP_Data WHERE doc_id = '" & reader.GetInt64(0) & "' ORDER BY id"
                         Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                         cn2.Open()
-                        Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
+                        Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
                         Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                         While dr.Read
                             Select Case dr.GetString(1)
@@ -1207,7 +1207,7 @@ Public Class frmExport
                     Else
                         Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                         cn2.Open()
-                        Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
+                        Dim cmd As New SqlClient.SqlCommand(sql, cn2)
                         Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                         While dr.Read
                             Select Case dr.GetString(1)
@@ -1321,13 +1321,13 @@ Public Class frmExport
                 Dim strDepositAmt As String = ""
                 'Get data fields
                 'Build the SQL string depending on the connection type
-                Dim kstr As String = "SELECT field_value, field_name FROM ARP_Data INNER JOIN ARP_Item ON ARP_Data.trans_id = ARP_Item.trans_id AND ARP_Data.doc_id = ARP_Item.id WHERE ARP_Item.id = @trans_id ORDER BY ARP_Data.id"
-                Dim transId As String = Convert.ToString(row.Cells(0).Value)
+                Dim sql As String = "SELECT field_value, field_name FROM ARP_Data INNER JOIN ARP_Item ON ARP_Data.trans_id = ARP_Item.trans_id AND ARP_Data.doc_id = ARP_Item.id WHERE ARP_Item.id = @trans_id ORDER BY ARP_Data.id"
+                Dim itemId As String = Convert.ToString(row.Cells(0).Value)
                 'Create StringBuilder to append item values
                 Dim sb As New System.Text.StringBuilder()
                 If frmMain.SQLLocation = "Local" Then
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn1)
-                    cmd.Parameters.AddWithValue("@trans_id", transId)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn1)
+                    cmd.Parameters.AddWithValue("@trans_id", itemId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     While dr.Read
                         Select Case dr.GetString(1)
@@ -1352,8 +1352,8 @@ Public Class frmExport
                 ElseIf frmMain.SQLLocation = "Demo" Then
                     Dim cn2 As New SqlServerCe.SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=YourPasswordHere;SSCE:Max Database Size=4091")
                     cn2.Open()
-                    Dim cmd As New SqlServerCe.SqlCeCommand(kstr, cn2)
-                    cmd.Parameters.AddWithValue("@trans_id", transId)
+                    Dim cmd As New SqlServerCe.SqlCeCommand(sql, cn2)
+                    cmd.Parameters.AddWithValue("@trans_id", itemId)
                     Dim dr As SqlServerCe.SqlCeDataReader = cmd.ExecuteReader
                     While dr.Read
                         Select Case dr.GetString(1)
@@ -1379,8 +1379,8 @@ Public Class frmExport
                 Else
                     Dim cn2 As New SqlClient.SqlConnection(frmMain.SQLConnectionString)
                     cn2.Open()
-                    Dim cmd As New SqlClient.SqlCommand(kstr, cn2)
-                    cmd.Parameters.AddWithValue("@trans_id", transId)
+                    Dim cmd As New SqlClient.SqlCommand(sql, cn2)
+                    cmd.Parameters.AddWithValue("@trans_id", itemId)
                     Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader
                     While dr.Read
                         Select Case dr.GetString(1)

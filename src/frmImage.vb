@@ -3,8 +3,7 @@ Imports System.Windows.Forms
 Public Class frmImage
 
     Private Sub Zoom(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZoom100.Click, btnZoom150.Click, btnZoom200.Click
-        Dim btn As New ToolStripMenuItem
-        btn = sender
+        Dim btn As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         ' The view is picked by the menu item's Name, so renaming an item in the designer leaves
         ' its click doing nothing.
         Select Case btn.Name
@@ -29,7 +28,7 @@ Public Class frmImage
         Me.Close()
     End Sub
 
-    Private Sub Image_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmImage_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' A value outside 1 to 4 loads no image, but the view and drag settings below still apply.
         If frmMain.ActiveImage = 1 Then
             img3.LoadImage(frmMain.imgARP2.FileName)
