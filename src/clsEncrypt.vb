@@ -202,13 +202,13 @@ Public Class clsEncrypt
         End Try
 
     End Function
-    Public Sub EncryptOrDecryptByte(ByVal strInputFile() As Byte, ByVal strOutputFile As String,
+    Public Sub EncryptOrDecryptByte(ByVal bytInput() As Byte, ByVal strOutputFile As String,
                                     ByVal bytKey() As Byte, ByVal bytIV() As Byte, ByVal Direction As CryptoAction)
 
         Try
 
             ' Setup file streams to handle input and output.
-            msInput = New MemoryStream(strInputFile)
+            msInput = New MemoryStream(bytInput)
             fsOutput = New FileStream(strOutputFile, FileMode.Create, FileAccess.Write)
             fsOutput.SetLength(0) 'make sure fsOutput is empty
 

@@ -11,7 +11,7 @@ Public Class frmAccounts
         Dim gobjectRs As DataSet
         Dim cmdString As String
         Dim i As Integer
-        Dim frmDBConnString As String
+        Dim connString As String
         Dim rst As DataTableReader
         Dim DBconn As clsDBconn
 
@@ -24,11 +24,11 @@ Public Class frmAccounts
         DBconn = New clsDBconn
         If frmAdmin.DataBase = "Local" Then
             ' Max Database Size is in megabytes, so the compact database file can grow to 4091 MB.
-            frmDBConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
-            gobjectRs = DBconn.SQL_CE_Data_Reader(cmdString, frmDBConnString)
+            connString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
+            gobjectRs = DBconn.SQL_CE_Data_Reader(cmdString, connString)
         Else
-            frmDBConnString = frmMain.SQLConnectionString
-            gobjectRs = DBconn.SQL_Data_Reader(cmdString, frmDBConnString)
+            connString = frmMain.SQLConnectionString
+            gobjectRs = DBconn.SQL_Data_Reader(cmdString, connString)
         End If
 
         rst = gobjectRs.CreateDataReader() ' fills from the start of the dataset
@@ -75,40 +75,40 @@ Public Class frmAccounts
         ' using the accounts info currently displayed on the form
         '***************************************************************************
         Dim cmdString As String
-        Dim frmDBConnString As String
+        Dim connString As String
         Dim DBconn As clsDBconn
         Dim r As DataGridViewRow
-        Dim accountT As String
+        Dim account As String
 
         ' Remove everything first
         cmdString = "DELETE FROM User_Accounts WHERE user_id = '" & Replace(frmAdmin.UserName, "'", "''") & "'"
         DBconn = New clsDBconn
         If frmAdmin.DataBase = "Local" Then
-            frmDBConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
-            DBconn.SQL_CE_Execute(cmdString, frmDBConnString)
+            connString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
+            DBconn.SQL_CE_Execute(cmdString, connString)
         Else
-            frmDBConnString = frmMain.SQLConnectionString
-            DBconn.SQL_Execute(cmdString, frmDBConnString)
+            connString = frmMain.SQLConnectionString
+            DBconn.SQL_Execute(cmdString, connString)
         End If
 
         ' Update with the current accounts 
         If frmAdmin.DataBase = "Local" Then
-            frmDBConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
+            connString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
             For Each r In dgvAccounts.Rows
                 ' Skips the blank row the grid keeps for new entries.
                 If ((Not r.IsNewRow)) Then
-                    accountT = r.Cells(0).Value
-                    cmdString = "INSERT INTO User_Accounts (user_id,accounts) VALUES ('" & Replace(frmAdmin.UserName, "'", "''") & "','" & Replace(accountT, "'", "''") & "')"
-                    DBconn.SQL_CE_Execute(cmdString, frmDBConnString)
+                    account = r.Cells(0).Value
+                    cmdString = "INSERT INTO User_Accounts (user_id,accounts) VALUES ('" & Replace(frmAdmin.UserName, "'", "''") & "','" & Replace(account, "'", "''") & "')"
+                    DBconn.SQL_CE_Execute(cmdString, connString)
                 End If
             Next
         Else
-            frmDBConnString = frmMain.SQLConnectionString
+            connString = frmMain.SQLConnectionString
             For Each r In dgvAccounts.Rows
                 If ((Not r.IsNewRow)) Then
-                    accountT = r.Cells(0).Value
-                    cmdString = "INSERT INTO User_Accounts (user_id,accounts) VALUES ('" & Replace(frmAdmin.UserName, "'", "''") & "','" & Replace(accountT, "'", "''") & "')"
-                    DBconn.SQL_Execute(cmdString, frmDBConnString)
+                    account = r.Cells(0).Value
+                    cmdString = "INSERT INTO User_Accounts (user_id,accounts) VALUES ('" & Replace(frmAdmin.UserName, "'", "''") & "','" & Replace(account, "'", "''") & "')"
+                    DBconn.SQL_Execute(cmdString, connString)
                 End If
             Next
         End If

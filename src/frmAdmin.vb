@@ -64,9 +64,9 @@ Public Class frmAdmin
                 Try
                     Dim SQLSecurityCon As New SqlConnection(frmMain.SQLConnectionString)
                     SQLSecurityCon.Open()
-                    Dim SQLuser_name As String = "SELECT UPPER(user_name) FROM Users " & _
+                    Dim SQLUserQuery As String = "SELECT UPPER(user_name) FROM Users " & _
                         "WHERE user_name = @user_name"
-                    Dim SQLSecurityCMD As New SqlCommand(SQLuser_name, SQLSecurityCon)
+                    Dim SQLSecurityCMD As New SqlCommand(SQLUserQuery, SQLSecurityCon)
                     SQLSecurityCMD.Parameters.AddWithValue("@user_name", dgvUsers.Rows(e.RowIndex).Cells(1).Value.ToString.ToUpper)
                     Dim SQLSecurityDR As SqlDataReader
                     SQLSecurityDR = SQLSecurityCMD.ExecuteReader
@@ -88,9 +88,9 @@ Public Class frmAdmin
                 Dim SecurityConStr As String = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
                 Dim SecurityCon As New SqlCeConnection(SecurityConStr)
                 SecurityCon.Open()
-                Dim user_name As String = "SELECT UPPER(user_name) FROM Users " & _
+                Dim UserQuery As String = "SELECT UPPER(user_name) FROM Users " & _
                     "WHERE user_name = @user_name"
-                Dim SecurityCMD As New SqlCeCommand(user_name, SecurityCon)
+                Dim SecurityCMD As New SqlCeCommand(UserQuery, SecurityCon)
                 SecurityCMD.Parameters.AddWithValue("@user_name", dgvUsers.Rows(e.RowIndex).Cells(1).Value.ToString.ToUpper)
                 Dim SecurityDR As SqlCeDataReader
                 SecurityDR = SecurityCMD.ExecuteReader
@@ -180,7 +180,7 @@ Public Class frmAdmin
         Dim SQLSecurityCon As New SqlConnection(frmMain.SQLConnectionString)
         SQLSecurityCon.Open()
         Dim SQLSecurityCMD As New SqlCommand("DELETE FROM Users WHERE user_name = @user_name", SQLSecurityCon)
-        SQLSecurityCMD.Parameters.AddWithValue("@user_name", Convert.ToString(UserName))
+        SQLSecurityCMD.Parameters.AddWithValue("@user_name", UserName)
         SQLSecurityCMD.ExecuteNonQuery()
         SQLSecurityCon.Close()
     End Sub
@@ -190,7 +190,7 @@ Public Class frmAdmin
         Dim SecurityCon As New SqlCeConnection(SecurityConStr)
         SecurityCon.Open()
         Dim SecurityCMD As New SqlCeCommand("DELETE FROM Users WHERE user_name = @user_name", SecurityCon)
-        SecurityCMD.Parameters.AddWithValue("@user_name", Convert.ToString(UserName))
+        SecurityCMD.Parameters.AddWithValue("@user_name", UserName)
         SecurityCMD.ExecuteNonQuery()
         SecurityCon.Close()
     End Sub
@@ -385,7 +385,7 @@ Public Class frmAdmin
 #End Region
 
 #Region "Codekey and Configuration Updates"
-    Private Sub txtCompanyCode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLbxCompanyCode.TextChanged
+    Private Sub txtLbxCompanyCode_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtLbxCompanyCode.TextChanged
         If txtLbxCompanyCode.Text <> txtLbxCompanyCode.Text.ToUpper Then
             txtLbxCompanyCode.Text = txtLbxCompanyCode.Text.ToUpper
             txtLbxCompanyCode.SelectionStart = txtLbxCompanyCode.TextLength
@@ -456,7 +456,7 @@ Public Class frmAdmin
         Dim DBconn As New clsDBconn
         Dim sql As String
         Dim dataset As DataSet
-        Dim marker As String
+        Dim connString As String
         Dim scon As SqlCeConnection
         Dim scmd As SqlCeCommand
         frmMain.InteruptLoading = True
@@ -465,18 +465,18 @@ Public Class frmAdmin
         Dim SQLcon As SqlConnection
         Dim SQLcmd As SqlCommand
         If rbLockboxLocal.Checked = True And frmMain.SQLLocation <> "Demo" Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\Lockbox.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            dataset = DBconn.SQL_CE_Data_Reader(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\Lockbox.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            dataset = DBconn.SQL_CE_Data_Reader(sql, connString)
             scon = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory & "\Lockbox.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
             scon.Open()
         ElseIf frmMain.SQLLocation = "Demo" And rbLockboxLocal.Checked = True Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            dataset = DBconn.SQL_CE_Data_Reader(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            dataset = DBconn.SQL_CE_Data_Reader(sql, connString)
             scon = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
             scon.Open()
         Else
-            marker = frmMain.SQLConnectionString
-            dataset = DBconn.SQL_Data_Reader(sql, marker)
+            connString = frmMain.SQLConnectionString
+            dataset = DBconn.SQL_Data_Reader(sql, connString)
             SQLcon = New SqlConnection(frmMain.SQLConnectionString)
             SQLcon.Open()
         End If
@@ -498,14 +498,14 @@ Public Class frmAdmin
         If scon IsNot Nothing Then scon.Close() Else SQLcon.Close()
         sql = "DELETE FROM Item WHERE cd_no BETWEEN " & txtCDFrom.Value & " AND " & txtCDTo.Value
         If rbLockboxLocal.Checked = True And frmMain.SQLLocation <> "Demo" Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\Lockbox.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            DBconn.SQL_CE_Execute(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\Lockbox.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            DBconn.SQL_CE_Execute(sql, connString)
         ElseIf frmMain.SQLLocation = "Demo" And rbLockboxLocal.Checked = True Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            DBconn.SQL_CE_Execute(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            DBconn.SQL_CE_Execute(sql, connString)
         Else
-            marker = frmMain.SQLConnectionString
-            DBconn.SQL_Execute(sql, marker)
+            connString = frmMain.SQLConnectionString
+            DBconn.SQL_Execute(sql, connString)
         End If
         frmMain.ssProgress.Visible = False
         frmMain.ssInfo.Text = "Done"
@@ -518,7 +518,7 @@ Public Class frmAdmin
         Dim DBconn As New clsDBconn
         Dim sql As String
         Dim dataset As DataSet
-        Dim marker As String
+        Dim connString As String
         Dim scon As SqlCeConnection
         Dim scmd As SqlCeCommand
         frmMain.InteruptLoading = True
@@ -527,18 +527,18 @@ Public Class frmAdmin
         Dim SQLcon As SqlConnection
         Dim SQLcmd As SqlCommand
         If rbARPLocal.Checked = True And frmMain.SQLLocation <> "Demo" Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            dataset = DBconn.SQL_CE_Data_Reader(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            dataset = DBconn.SQL_CE_Data_Reader(sql, connString)
             scon = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
             scon.Open()
         ElseIf frmMain.SQLLocation = "Demo" And rbARPLocal.Checked = True Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            dataset = DBconn.SQL_CE_Data_Reader(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            dataset = DBconn.SQL_CE_Data_Reader(sql, connString)
             scon = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091")
             scon.Open()
         Else
-            marker = frmMain.SQLConnectionString
-            dataset = DBconn.SQL_Data_Reader(sql, marker)
+            connString = frmMain.SQLConnectionString
+            dataset = DBconn.SQL_Data_Reader(sql, connString)
             SQLcon = New SqlConnection(frmMain.SQLConnectionString)
             SQLcon.Open()
         End If
@@ -561,14 +561,14 @@ Public Class frmAdmin
         If scon IsNot Nothing Then scon.Close() Else SQLcon.Close()
         sql = "DELETE FROM ARP_Item WHERE cd_no BETWEEN " & txtCDFrom.Value & " AND " & txtCDTo.Value
         If rbARPLocal.Checked = True And frmMain.SQLLocation <> "Demo" Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            DBconn.SQL_CE_Execute(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\ARP.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            DBconn.SQL_CE_Execute(sql, connString)
         ElseIf frmMain.SQLLocation = "Demo" And rbARPLocal.Checked = True Then
-            marker = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
-            DBconn.SQL_CE_Execute(sql, marker)
+            connString = "DataSource=" & My.Utils.GetDataDirectory & "\Demo.sdf;pwd=YOUR_DB_PASSWORD;SSCE:Max Database Size=4091"
+            DBconn.SQL_CE_Execute(sql, connString)
         Else
-            marker = frmMain.SQLConnectionString
-            DBconn.SQL_Execute(sql, marker)
+            connString = frmMain.SQLConnectionString
+            DBconn.SQL_Execute(sql, connString)
         End If
         frmMain.ssProgress.Visible = False
         frmMain.ssInfo.Text = "Done"
@@ -578,7 +578,7 @@ Public Class frmAdmin
     End Sub
 
     Private Sub btnPurge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPurge.Click
-        Dim ans As Integer = MessageBox.Show("Are you sure you want to remove the designated CD's from the database?", "Remove Data", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        Dim ans As DialogResult = MessageBox.Show("Are you sure you want to remove the designated CD's from the database?", "Remove Data", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
         If ans = Windows.Forms.DialogResult.Yes Then
             frmMain.ssInfo.Text = "Removing CD's " & txtCDFrom.Value & " to " & txtCDTo.Value & "..."
             My.Application.DoEvents()

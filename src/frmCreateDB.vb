@@ -64,7 +64,7 @@ Public Class frmCreateDB
     End Sub
 
     Private Sub btnCreate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreate.Click
-        Dim mySqlConnection As SqlConnection
+        Dim connection As SqlConnection
 
         ' "(none)" is the placeholder added when the form is shown. An empty name also exits
         ' without any message.
@@ -77,13 +77,13 @@ Public Class frmCreateDB
         'Check Connection
         Try
             If rbSQLAuthentication.Checked = True Then
-                mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, "master", txtUserName.Text, txtPassword.Text))
+                connection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, "master", txtUserName.Text, txtPassword.Text))
 
             Else
 
-                mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, "master", Nothing, Nothing))
+                connection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, "master", Nothing, Nothing))
             End If
-            mySqlConnection.Open()
+            connection.Open()
         Catch ex As Exception
             MessageBox.Show("There was a problem connecting to the specified SQL Server.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
             btnCreate.Enabled = True
@@ -95,11 +95,11 @@ Public Class frmCreateDB
 
             ' Doubling ']' keeps the name one bracketed identifier. For example, a]b becomes
             ' [a]]b].
-            Dim cmdCreate As New SqlCommand("CREATE DATABASE [" & txtDBName.Text.Replace("]", "]]") & "]", mySqlConnection)
+            Dim cmdCreate As New SqlCommand("CREATE DATABASE [" & txtDBName.Text.Replace("]", "]]") & "]", connection)
             cmdCreate.ExecuteNonQuery()
-            mySqlConnection.Close()
+            connection.Close()
         Catch ex As Exception
-            mySqlConnection.Close()
+            connection.Close()
             MessageBox.Show("There was a problem creating database " & txtDBName.Text & " on the SQL Server.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
             btnCreate.Enabled = True
             Exit Sub
@@ -109,24 +109,24 @@ Public Class frmCreateDB
         If rbSQLAuthentication.Checked = True Then
             ' Reconnect with the new database as the default, so the script's tables are built
             ' there and not in master.
-            mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, txtDBName.Text, txtUserName.Text, txtPassword.Text))
+            connection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, txtDBName.Text, txtUserName.Text, txtPassword.Text))
 
         Else
 
-            mySqlConnection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, txtDBName.Text, Nothing, Nothing))
+            connection = New SqlConnection(frmDB.ConnectionString(cboServer.Text, txtDBName.Text, Nothing, Nothing))
         End If
         ' The script ships beside the program, in the data directory. A statement that fails, or a
         ' script that can't be read, is reported like the steps above.
         Try
-            mySqlConnection.Open()
+            connection.Open()
 
-            Dim SqlCommand As String() = File.ReadAllText(My.Utils.GetDataDirectory() & "\Create Database.sql").Split(New Char() {"#"c})
+            Dim scriptStatements As String() = File.ReadAllText(My.Utils.GetDataDirectory() & "\Create Database.sql").Split(New Char() {"#"c})
             ' The script is split on '#', and the piece after the last '#' is never run. For example,
             ' "A#B#" gives "A", "B", "" and only A and B execute, so every statement must end with
             ' '#'.
-            For iCont As Integer = 0 To SqlCommand.Length - 2
-                Dim ccc As New SqlCommand(SqlCommand(iCont).Trim, mySqlConnection)
-                ccc.ExecuteNonQuery()
+            For i As Integer = 0 To scriptStatements.Length - 2
+                Dim cmd As New SqlCommand(scriptStatements(i).Trim, connection)
+                cmd.ExecuteNonQuery()
 
                 My.Application.DoEvents()
             Next
@@ -134,7 +134,7 @@ Public Class frmCreateDB
             MessageBox.Show("There was a problem creating the tables of database " & txtDBName.Text & " on the SQL Server.", "No Connection", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         Finally
-            mySqlConnection.Close()
+            connection.Close()
             btnCreate.Enabled = True
         End Try
 

@@ -3,7 +3,6 @@ Imports Microsoft.SqlServer.Management.Smo
 Imports Microsoft.SqlServer.Management.Common
 Imports System.IO
 Imports System.Xml
-Imports System.Text
 
 Public Class frmDB
 
@@ -295,36 +294,35 @@ Public Class frmDB
         If Not frmMain.SQLXML = "" Then
         Dim doc As New XmlDocument()
         doc.LoadXml(frmMain.SQLXML)
-        Dim xmlServers As XmlNodeList
-        Dim xmlServer As XmlNode
-            Dim ConnectionString As StringBuilder = New StringBuilder
+        Dim nodes As XmlNodeList
+        Dim node As XmlNode
 
             ' Authentication is restored before the server loop because LoadDatabaseList reads the
             ' radio buttons and the credentials.
-            xmlServers = doc.SelectNodes("/Root/Authentication")
-            For Each xmlServer In xmlServers
+            nodes = doc.SelectNodes("/Root/Authentication")
+            For Each node In nodes
                 ' Children are read by position: Type, then UID, then Password, in the order
                 ' OK_Click writes them. A Windows entry has only Type.
-                If xmlServer.ChildNodes(0).InnerXml = "SQL" Then
+                If node.ChildNodes(0).InnerXml = "SQL" Then
                     Me.rbSQLAuthentication.Checked = True
-                    Me.txtUserName.Text = xmlServer.ChildNodes(1).InnerText
-                    Me.txtPassword.Text = xmlServer.ChildNodes(2).InnerText
+                    Me.txtUserName.Text = node.ChildNodes(1).InnerText
+                    Me.txtPassword.Text = node.ChildNodes(2).InnerText
                 Else
                     Me.rbWindowsAuthentication.Checked = True
                 End If
             Next
-            xmlServers = doc.SelectNodes("/Root")
-            For Each xmlServer In xmlServers
+            nodes = doc.SelectNodes("/Root")
+            For Each node In nodes
                 'set the server 
-                Me.cboServer.SelectedIndex = Me.cboServer.Items.IndexOf(xmlServer.ChildNodes(0).InnerText)
+                Me.cboServer.SelectedIndex = Me.cboServer.Items.IndexOf(node.ChildNodes(0).InnerText)
                 ' A saved server that the search did not list is typed in as the user would.
-                If Me.cboServer.SelectedIndex < 0 Then Me.cboServer.Text = xmlServer.ChildNodes(0).InnerText
+                If Me.cboServer.SelectedIndex < 0 Then Me.cboServer.Text = node.ChildNodes(0).InnerText
                 LoadDatabaseList()
                 'set the db
-                Me.cboDatabase.SelectedIndex = Me.cboDatabase.Items.IndexOf(xmlServer.ChildNodes(1).InnerText)
+                Me.cboDatabase.SelectedIndex = Me.cboDatabase.Items.IndexOf(node.ChildNodes(1).InnerText)
             Next
             'close references
-            doc = Nothing : xmlServers = Nothing : xmlServer = Nothing
+            doc = Nothing : nodes = Nothing : node = Nothing
         End If
 
         Me.grpRemote.Enabled = True

@@ -14,7 +14,7 @@ Public Class frmLockbox
     Private Sub frmLockbox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim gobjectRs As DataSet
         Dim cmdString As String
-        Dim frmDBConnString As String
+        Dim connString As String
         Dim rst As DataTableReader
         Dim DBconn As New clsDBconn
 
@@ -22,11 +22,11 @@ Public Class frmLockbox
         cmdString = "SELECT lockboxes FROM User_Lockbox WHERE user_id = '" & Replace(frmAdmin.UserName, "'", "''") & "' ORDER BY id"
 
         If frmAdmin.DataBase = "Local" Then
-            frmDBConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
-            gobjectRs = DBconn.SQL_CE_Data_Reader(cmdString, frmDBConnString)
+            connString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
+            gobjectRs = DBconn.SQL_CE_Data_Reader(cmdString, connString)
         Else
-            frmDBConnString = frmMain.SQLConnectionString
-            gobjectRs = DBconn.SQL_Data_Reader(cmdString, frmDBConnString)
+            connString = frmMain.SQLConnectionString
+            gobjectRs = DBconn.SQL_Data_Reader(cmdString, connString)
         End If
 
         rst = gobjectRs.CreateDataReader()
@@ -52,7 +52,7 @@ Public Class frmLockbox
     ''' filter and the main form's lockbox list are read again when the user is the one logged in.
     ''' </summary>
     Private Sub UpdateLockboxes()
-        Dim frmDBConnString As String
+        Dim connString As String
         Dim DBconn As New clsDBconn
         Dim statements As New List(Of String)
 
@@ -66,8 +66,8 @@ Public Class frmLockbox
 
         For Each cmdString As String In statements
             If frmAdmin.DataBase = "Local" Then
-                frmDBConnString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
-                DBconn.SQL_CE_Execute(cmdString, frmDBConnString)
+                connString = "DataSource=" & My.Utils.GetDataDirectory() & "\ARP.sdf;pwd=" & "YOUR_DB_PASSWORD" & ";SSCE:Max Database Size=4091"
+                DBconn.SQL_CE_Execute(cmdString, connString)
             Else
                 DBconn.SQL_Execute(cmdString, frmMain.SQLConnectionString)
             End If

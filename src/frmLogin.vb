@@ -28,9 +28,9 @@ Public Class frmLogin
             DialogResult = DialogResult.OK
             Me.Close()
         Else
-            Dim strRetry As DialogResult = MessageBox.Show("User name or password is incorrect.", "Invalid Login", _
+            Dim answer As DialogResult = MessageBox.Show("User name or password is incorrect.", "Invalid Login", _
                 MessageBoxButtons.RetryCancel, MessageBoxIcon.Information)
-            If strRetry = Windows.Forms.DialogResult.Retry Then
+            If answer = Windows.Forms.DialogResult.Retry Then
                 txtUsername.Text = ""
                 txtPassword.Text = ""
                 txtUsername.Focus()

@@ -19,16 +19,16 @@ Public Class frmNewPassword
             ConnString = frmMain.SQLConnectionString
             DS = DB.SQL_Data_Reader(SQLstring, ConnString)
         End If
-        Dim dt As DataTableReader
-        dt = DS.CreateDataReader()
-        While dt.Read
-            If txtOldPassword.Text <> dt.GetString(0) Then
+        Dim reader As DataTableReader
+        reader = DS.CreateDataReader()
+        While reader.Read
+            If txtOldPassword.Text <> reader.GetString(0) Then
                 MessageBox.Show("The old password you entered is incorrect.", "Incorrect Password", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 txtOldPassword.Text = ""
                 Exit Sub
             End If
         End While
-        dt.Close()
+        reader.Close()
 
         'check passwords
         If txtPass1.Text <> txtPass2.Text Then
@@ -95,12 +95,12 @@ Public Class frmNewPassword
                 ConnString = frmMain.SQLConnectionString
                 DS = DB.SQL_Data_Reader(SQLstring, ConnString)
             End If
-            Dim dt As DataTableReader
-            dt = DS.CreateDataReader()
-            While dt.Read
-                txtOldPassword.Text = dt.GetString(0)
+            Dim reader As DataTableReader
+            reader = DS.CreateDataReader()
+            While reader.Read
+                txtOldPassword.Text = reader.GetString(0)
             End While
-            dt.Close()
+            reader.Close()
             txtOldPassword.Enabled = False
         End If
     End Sub
