@@ -129,17 +129,17 @@ Partial Public Class frmMain
         Else
             btnLbxSearch.Enabled = False
             btnLbxAdvSearch.Enabled = False
-            Dim src_connection As SqlCeConnection
+            Dim ceConn As SqlCeConnection
             Dim cn As SqlConnection
             ssInfo.Text = "Registering CD " & CDNumber & "..."
             ssProgress.Visible = True
             My.Application.DoEvents()
             If SQLLocation = "Local" Then
-                src_connection = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=DB_PASSWORD;SSCE:Max Database Size=4091")
-                src_connection.Open()
+                ceConn = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Lockbox.sdf;pwd=DB_PASSWORD;SSCE:Max Database Size=4091")
+                ceConn.Open()
             ElseIf SQLLocation = "Demo" Then
-                src_connection = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=DB_PASSWORD;SSCE:Max Database Size=4091")
-                src_connection.Open()
+                ceConn = New SqlCeConnection("DataSource=" & My.Utils.GetDataDirectory() & "\Demo.sdf;pwd=DB_PASSWORD;SSCE:Max Database Size=4091")
+                ceConn.Open()
             Else
                 cn = New SqlClient.SqlConnection(SQLConnectionString)
                 cn.Open()
@@ -154,13 +154,13 @@ Partial Public Class frmMain
                         ' CD or folder. Local viewing therefore decrypts from CDDrive again and needs
                         ' the source present. Demo and server store the decrypted bytes instead.
                         SQLString = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "','" & SqlText(node.ChildNodes(4).InnerXml) & "','" & SqlText(node.ChildNodes(5).InnerXml) & "'," & CStr(CDNumber) & ")"
-                        LastID = DBConn.SQL_CE_Execute_Scalar(SQLString, src_connection)
+                        LastID = DBConn.SQL_CE_Execute_Scalar(SQLString, ceConn)
                     ElseIf SQLLocation = "Demo" Then
                         Dim Front() As Byte = enc.EncryptOrDecryptStream(CDDrive & node.ChildNodes(4).InnerXml, enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
                         Dim Rear() As Byte = enc.EncryptOrDecryptStream(CDDrive & node.ChildNodes(5).InnerXml, enc.CreateKey("ENCRYPTION_KEY"), enc.CreateIV("ENCRYPTION_IV"), clsEncrypt.CryptoAction.ActionDecrypt).ToArray
 
                         SQLString = "INSERT INTO Item (trans_id,doc_type,sequence,date_processed,front_file,rear_file,cd_no) VALUES ('" & SqlText(trans_id) & "','" & SqlText(node.ChildNodes(1).InnerXml.Replace("Stub", "Coupon")) & "'," & SqlNumber(node.ChildNodes(2).InnerXml) & ",'" & SqlText(node.ChildNodes(3).InnerXml) & "',@front,@rear," & CStr(CDNumber) & ")"
-                        Dim cmd As New SqlCeCommand(SQLString, src_connection)
+                        Dim cmd As New SqlCeCommand(SQLString, ceConn)
 
                         cmd.Parameters.AddWithValue("@front", Front)
                         cmd.Parameters.AddWithValue("@rear", Rear)
@@ -168,7 +168,7 @@ Partial Public Class frmMain
                         cmd.ExecuteNonQuery()
                         ' The identity is read on the same open connection straight after the insert.
                         ' It becomes doc_id for this document's Data rows.
-                        cmd = New SqlCeCommand("SELECT @@IDENTITY", src_connection)
+                        cmd = New SqlCeCommand("SELECT @@IDENTITY", ceConn)
                         LastID = CLng(cmd.ExecuteScalar)
                     Else
 
@@ -204,7 +204,7 @@ Partial Public Class frmMain
                             SQLString = "INSERT INTO Data (trans_id,field_name,field_value,doc_id,number_value) VALUES ('" & SqlText(trans_id) & "','" & SqlText(field.ChildNodes(0).InnerXml) & "','" & SqlText(field.ChildNodes(1).InnerXml.Replace("$", "").Replace(",", "").Replace("?", "0")) & "'," & CStr(LastID) & ",0)"
                         End If
                         If SQLLocation = "Local" Or SQLLocation = "Demo" Then
-                            DBConn.SQL_CE_Execute_Connection_Open(SQLString, src_connection)
+                            DBConn.SQL_CE_Execute_Connection_Open(SQLString, ceConn)
                         Else
                             DBConn.SQL_Execute_Connection_Open(SQLString, cn)
                         End If
@@ -216,11 +216,11 @@ Partial Public Class frmMain
                 Next
             Catch
                 ' A CD that fails part way is taken out again, so that it can be registered once more.
-                RemoveCDRows("Item", "Data", CDNumber, If(SQLLocation = "Local" Or SQLLocation = "Demo", CType(src_connection, DbConnection), cn))
+                RemoveCDRows("Item", "Data", CDNumber, If(SQLLocation = "Local" Or SQLLocation = "Demo", CType(ceConn, DbConnection), cn))
                 Throw
             Finally
                 If SQLLocation = "Local" Or SQLLocation = "Demo" Then
-                    src_connection.Close()
+                    ceConn.Close()
                 Else
                     cn.Close()
                 End If
