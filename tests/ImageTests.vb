@@ -2,9 +2,9 @@ Imports System.Data.SqlServerCe
 Imports System.Drawing
 Imports ARP_Viewer
 
-' Issue 7: showing an item and the image tools of frmMain (frmMain.StartAndToolbars.vb,
-' LockboxRegisterAndImages, LockboxItems, ArpDisplayAndRegister). Each image of a
-' test CD is 300 + n pixels wide (CdMaker.ImageWidth), so a viewer's FileWith tells which it shows.
+' Showing an item and the image tools of frmMain (frmMain.StartAndToolbars.vb, LockboxRegisterAndImages,
+' LockboxItems, ArpDisplayAndRegister). Each image of a test CD is 300 + n pixels wide
+' (CdMaker.ImageWidth), so a viewer's FileWith tells which it shows.
 Public Class ImageTests
     Private Shared Function Fields(amount As String) As Dictionary(Of String, String)
         Return New Dictionary(Of String, String) From {{"Check Amount", amount}, {"Check Number", "1001"}, {"Lockbox Number", "7001"}, {"Batch Number", "1"}}

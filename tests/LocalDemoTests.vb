@@ -187,7 +187,7 @@ Public Class LocalDemoTests
                End Sub)
     End Sub
 
-    ' Showing an item fills its detail rows and shows its check and coupon. In Local (issue 6) the images come from
+    ' Showing an item fills its detail rows and shows its check and coupon. In Local the images come from
     ' the registered zip, found again in Extract\Files by its CD number after another CD was registered.
     <Theory, InlineData("Local"), InlineData("Demo")>
     Public Sub ShowsItemWithDetailAndImages(location As String)

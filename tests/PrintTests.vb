@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports ARP_Viewer
 
-' Issue 8: Print Batch (FrmLbxPrint.vb, frmARPPrint.vb). The report stand-in prints each page as
+' Print Batch (FrmLbxPrint.vb, frmARPPrint.vb). The report stand-in prints each page as
 ' Prints\report_<time>_pageNNN.png, 8.5 x 11 inches at 100 pixels an inch.
 Public Class PrintTests
     ' Answers the file dialog that "Print Items From File" opens: types the zip's name, presses Open.
